@@ -1,0 +1,35 @@
+Imports System.IO
+
+''' <summary>
+''' Writes the title of every fltsim.* section in each sim.cfg under Boats, then GroundVehicles, one
+''' per line.
+''' </summary>
+Friend Class SimObjectTitleExporter
+    Public Shared Sub ExportTitles(ByVal filePath As String)
+        ' An existing file at filePath is overwritten.
+        Dim writer As New StreamWriter(filePath)
+
+        Dim boatFiles As String() = Directory.GetFiles(rxKwJ.XRHEc & "\Simobjects\Boats\", "sim.cfg", SearchOption.AllDirectories)
+        For Each boatFile As String In boatFiles
+            Dim boatConfig As New OftJt(boatFile)
+            ' StartsWith is case-sensitive, so only lowercase "fltsim." sections are listed.
+            For Each section As String In boatConfig.mKYEx().Where(Function(sectionName) sectionName.StartsWith("fltsim."))
+
+                writer.Write(boatConfig.MRceJ(section, "title").ToString() & vbNewLine)
+
+            Next
+        Next
+
+        Dim vehicleFiles As String() = Directory.GetFiles(rxKwJ.XRHEc & "\Simobjects\GroundVehicles\", "sim.cfg", SearchOption.AllDirectories)
+
+        For Each vehicleFile As String In vehicleFiles
+            Dim vehicleConfig As New OftJt(vehicleFile)
+            For Each section As String In vehicleConfig.mKYEx().Where(Function(sectionName) sectionName.StartsWith("fltsim."))
+
+                writer.Write(vehicleConfig.MRceJ(section, "title").ToString() & vbNewLine)
+
+            Next
+        Next
+        writer.Close()
+    End Sub
+End Class

@@ -1,0 +1,127 @@
+Partial Public Class frmMode
+    Private config As New OftJt(Application.StartupPath & "\config.ini")
+    ''' <summary>
+    ''' Holds "Server", "Client" or "Single". Any other stored value is kept as read and matches no
+    ''' branch.
+    ''' </summary>
+    Private mode As String = ""
+    Private splash As New frmSplash()
+
+    Public Sub New()
+        InitializeComponent()
+    End Sub
+
+    Private Sub radioButton1_Click(ByVal sender As Object, ByVal e As EventArgs)
+        SetServerMode()
+    End Sub
+
+    Private Sub radioButton2_Click(ByVal sender As Object, ByVal e As EventArgs)
+        SetClientMode()
+    End Sub
+
+    Private Sub radioButton3_Click(ByVal sender As Object, ByVal e As EventArgs)
+        SetSingleMode()
+    End Sub
+
+    ''' <summary>
+    ''' AskAgain is passed only "false" here. Unticking the box passes nothing.
+    ''' </summary>
+    Private Sub btnValidate_Click(ByVal sender As Object, ByVal e As EventArgs)
+        config.fieVp("Mode", "Current", mode)
+        If checkBox1.Checked Then
+            config.fieVp("Mode", "AskAgain", "false")
+        End If
+
+        If mode = "Server" Then
+            rxKwJ.pKLXM = "Server"
+            config.fieVp("HTTPServer", "Active", "true")
+            ' The Server IP from textBox4 is used for both the HTTP and CCP entries. Client mode
+            ' does the same.
+            config.fieVp("HTTPServer", "IP", textBox4.Text)
+            config.fieVp("HTTPServer", "Port", textBox2.Text)
+            config.fieVp("CCPServer", "Active", "true")
+            config.fieVp("CCPServer", "IP", textBox4.Text)
+            config.fieVp("CCPServer", "Port", textBox1.Text)
+            config.fieVp("HTTPClient", "Active", "false")
+            config.fieVp("CCPClient", "Active", "false")
+        End If
+
+        If mode = "Client" Then
+            rxKwJ.pKLXM = "Client"
+            config.fieVp("HTTPServer", "Active", "false")
+            config.fieVp("CCPServer", "Active", "false")
+            config.fieVp("HTTPClient", "Active", "true")
+            config.fieVp("HTTPClient", "IP", textBox4.Text)
+            config.fieVp("HTTPClient", "Port", textBox2.Text)
+            config.fieVp("CCPClient", "Active", "true")
+            config.fieVp("CCPClient", "IP", textBox4.Text)
+            config.fieVp("CCPClient", "Port", textBox1.Text)
+        End If
+
+        If mode = "Single" Then
+            rxKwJ.pKLXM = "Single"
+            config.fieVp("HTTPServer", "Active", "false")
+            config.fieVp("CCPServer", "Active", "false")
+            config.fieVp("HTTPClient", "Active", "false")
+            config.fieVp("CCPClient", "Active", "false")
+        End If
+
+        Dim currentForm As Form = Form.ActiveForm
+        Me.Hide()
+        currentForm.Show()
+        splash.Close()
+        Close()
+    End Sub
+
+    Private Sub frmMode_Load(ByVal sender As Object, ByVal e As EventArgs)
+        mode = config.MRceJ("Mode", "Current").ToString()
+        If mode = "Server" Then
+            SetServerMode()
+        End If
+        If mode = "Client" Then
+            SetClientMode()
+        End If
+        If mode = "Single" Then
+            SetSingleMode()
+        End If
+        ' An empty stored mode falls back to Single.
+        If mode = "" Then
+            SetSingleMode()
+        End If
+        ' ShowDialog blocks Load until the splash closes itself after three seconds, so this form
+        ' is shown only after the splash.
+        Me.Hide()
+        splash.ShowDialog()
+    End Sub
+
+    ''' <summary>
+    ''' Only the other two buttons are cleared. The matching button's Checked state is left as is.
+    ''' </summary>
+    Private Sub SetServerMode()
+        textBox4.Text = config.MRceJ("HTTPServer", "IP").ToString()
+        textBox2.Text = config.MRceJ("HTTPServer", "Port").ToString()
+        textBox1.Text = config.MRceJ("CCPServer", "Port").ToString()
+        radioButton2.Checked = False
+        radioButton3.Checked = False
+        mode = "Server"
+        groupBox1.Visible = True
+    End Sub
+
+    Private Sub SetClientMode()
+        textBox4.Text = config.MRceJ("HTTPClient", "IP").ToString()
+        textBox2.Text = config.MRceJ("HTTPClient", "Port").ToString()
+        textBox1.Text = config.MRceJ("CCPClient", "Port").ToString()
+        radioButton1.Checked = False
+        radioButton3.Checked = False
+        mode = "Client"
+        groupBox1.Visible = True
+    End Sub
+
+    Private Sub SetSingleMode()
+        radioButton1.Checked = False
+        radioButton2.Checked = False
+        mode = "Single"
+        ' Single mode hides the settings but leaves the fields' contents unchanged.
+        groupBox1.Visible = False
+    End Sub
+End Class
