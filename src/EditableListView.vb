@@ -40,9 +40,8 @@ Public Class EditableListView
         ''' lParam is passed ByRef so the list view both reads the request from the RECT and writes
         ''' the bounds back into it.
         ''' </summary>
-        <DllImport("user32.dll", EntryPoint:="SendMessage", SetLastError:=True)>
         Public Shared Function SendMessage(ByVal hWnd As IntPtr, ByVal wMsg As Int32, ByVal wParam As Int32, ByRef lParam As Rectangle) As Integer
-
+            Return WinApiStandIn.User32.SendMessage(hWnd, wMsg, wParam, lParam.Left, lParam.Top, lParam.Right, lParam.bottom)
         End Function
 
     End Class
@@ -84,6 +83,15 @@ Public Class EditableListView
         Set(ByVal fre As Boolean)
             FullRowEditMode = fre
 
+        End Set
+    End Property
+
+    Private doubleClickMode As Boolean
+
+    Public WriteOnly Property DoubleClickActivation As Boolean
+        ' Opens the cell editor on a double click instead of the mouse up.
+        Set(ByVal activate As Boolean)
+            doubleClickMode = activate
         End Set
     End Property
 
@@ -312,6 +320,15 @@ Public Class EditableListView
 #Region "Mouse events handling"
 
     Protected Overrides Sub OnMouseUp(ByVal e As MouseEventArgs)
+        If Not doubleClickMode Then OpenCellEditor(e)
+    End Sub
+
+    Protected Overrides Sub OnMouseDoubleClick(ByVal e As MouseEventArgs)
+        MyBase.OnMouseDoubleClick(e)
+        If doubleClickMode Then OpenCellEditor(e)
+    End Sub
+
+    Private Sub OpenCellEditor(ByVal e As MouseEventArgs)
         ' The user has clicked the cell, so locate and show the editing control.
         Try
             cboEditor.Visible = False
@@ -422,7 +439,7 @@ Public Class EditableListView
                     Return
                 ElseIf Items.Count > 0 And Columns(0).Text = "Convoy" Then
                     ' Convoys cannot be deleted while the simulation runs.
-                    If Not stMainFormData.bSimuRunning Then
+                    If Not PlannerData.SimRunning Then
                         CMSConvoys.Show(Me, e.Location)
                     End If
                     Return

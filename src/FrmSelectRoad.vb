@@ -42,7 +42,7 @@ Public Class FrmSelectRoad
         Thread.CurrentThread.CurrentUICulture = New System.Globalization.CultureInfo("en-US")
 
         InitializeComponent()
-        Me.Text = Path.GetFileNameWithoutExtension(GlobalVariable.OsmPath)
+        Me.Text = Path.GetFileNameWithoutExtension(PlannerData.MapPath)
 
         '--Not invisible but totally transparent
         Me.SetStyle(ControlStyles.SupportsTransparentBackColor, True)
@@ -73,12 +73,12 @@ Public Class FrmSelectRoad
             Dim myMap As OsmSharp.UI.Map.Map = New OsmSharp.UI.Map.Map()
             Me.Refresh()
             ' create router.
-            _router = Router.CreateLiveFrom(New PBFOsmStreamSource(New FileInfo(GlobalVariable.OsmPath).OpenRead()),
+            _router = Router.CreateLiveFrom(New PBFOsmStreamSource(New FileInfo(PlannerData.MapPath).OpenRead()),
                                             New OsmRoutingInterpreter())
 
             ' The PBF file is opened a second time and loaded into memory for drawing. The router
             ' reads its own stream of the same file.
-            Dim dsro As MemoryDataSource = MemoryDataSource.CreateFromPBFStream(New FileInfo(GlobalVariable.OsmPath).OpenRead())
+            Dim dsro As MemoryDataSource = MemoryDataSource.CreateFromPBFStream(New FileInfo(PlannerData.MapPath).OpenRead())
 
             myMap.AddLayer(New LayerOsm(dsro, interpreter, myMap.Projection))
 
@@ -93,7 +93,7 @@ Public Class FrmSelectRoad
             ' Set the map into the control after all data is loaded
             mapControl1.Map = myMap
             mapControl1.MapZoom = 15.0F
-            mapControl1.MapCenter = New GeoCoordinate(GlobalVariable.NewGpsPosition.Latitude, GlobalVariable.NewGpsPosition.Longitude)
+            mapControl1.MapCenter = New GeoCoordinate(PlannerData.RouteStart.Latitude, PlannerData.RouteStart.Longitude)
 
 
             '' react on mouse moves.
@@ -157,7 +157,7 @@ Public Class FrmSelectRoad
                             _layerPoints.AddPoint(searchPoint.Location, 15.0F, SimpleColor.FromKnownColor(OsmSharp.UI.KnownColor.Black).Value)
                             _layerPoints.AddPoint(searchPoint.Location, 7.0F, SimpleColor.FromKnownColor(OsmSharp.UI.KnownColor.Green).Value)
                             points.Add(searchPoint)
-                            GlobalVariable.NewGpsPosition = New GeoCoordinate(searchPoint.Location.Latitude, searchPoint.Location.Longitude)
+                            PlannerData.RouteStart = New GeoCoordinate(searchPoint.Location.Latitude, searchPoint.Location.Longitude)
                         End If
                     Else
 
@@ -177,7 +177,7 @@ Public Class FrmSelectRoad
                             _layerPoints.AddPoint(searchPoint.Location, 15.0F, SimpleColor.FromKnownColor(OsmSharp.UI.KnownColor.Black).Value)
                             _layerPoints.AddPoint(searchPoint.Location, 7.0F, SimpleColor.FromKnownColor(OsmSharp.UI.KnownColor.Red).Value)
                             points.Add(searchPoint)
-                            GlobalVariable.EndGpsPosition = New GeoCoordinate(searchPoint.Location.Latitude, searchPoint.Location.Longitude)
+                            PlannerData.RouteEnd = New GeoCoordinate(searchPoint.Location.Latitude, searchPoint.Location.Longitude)
                         End If
                     End If
 
@@ -197,14 +197,14 @@ Public Class FrmSelectRoad
                             ' add the route.
                             _layerRoute.AddRoute(route)
 
-                            Dim Num As String = GlobalVariable.GiveNumFileCreated(System.Windows.Forms.Application.StartupPath & "\Tmp", "Column_route*.gpx", True)
+                            Dim Num As String = PlannerData.CountFiles(System.Windows.Forms.Application.StartupPath & "\Tmp", "Column_route*.gpx", True)
 
                             Dim routeFile As FileInfo = New FileInfo(System.Windows.Forms.Application.StartupPath & "\Tmp\Column_route" & Num & ".gpx")
                             Dim writeStream As Stream = routeFile.OpenWrite()
                             route.SaveAsGpx(writeStream)
                             writeStream.Close()
 
-                            GlobalVariable.MyRoad = System.Windows.Forms.Application.StartupPath & "\Tmp\Column_route" & Num & ".gpx"
+                            PlannerData.WaypointFile = System.Windows.Forms.Application.StartupPath & "\Tmp\Column_route" & Num & ".gpx"
                         End If
                     End If
                 End If
@@ -270,8 +270,8 @@ Public Class FrmSelectRoad
         writer.Flush()
         writer.Close()
 
-        GlobalVariable.MyRoad = fileName
-        GlobalVariable.RtfindState = "Ended"
+        PlannerData.WaypointFile = fileName
+        PlannerData.LoadStatus = "Ended"
 
 
     End Sub
@@ -285,26 +285,26 @@ Public Class FrmSelectRoad
 
             ' Auto mode reopens Column_route<Num>.gpx, so this number must name the file the last
             ' map click wrote.
-            Dim Num As String = GlobalVariable.GiveNumFileCreated(System.Windows.Forms.Application.StartupPath & "\Tmp", "Column_route*.gpx", False)
-            GlobalVariable.CoordLoad = Nothing
-            GlobalVariable.StartCoord = Nothing
+            Dim Num As String = PlannerData.CountFiles(System.Windows.Forms.Application.StartupPath & "\Tmp", "Column_route*.gpx", False)
+            PlannerData.Latitudes = Nothing
+            PlannerData.RouteStart = Nothing
 
             If radioBtnAuto.Checked = True Then
                 'Open RoadFile
-                GlobalVariable.GetGlobalRoad(System.Windows.Forms.Application.StartupPath & "\Tmp\Column_route" & Num & ".gpx", "")
+                PlannerData.ReadGpx(System.Windows.Forms.Application.StartupPath & "\Tmp\Column_route" & Num & ".gpx", "")
             Else
 
                 '------------------------------------------------
                 'Open MyGpxFile
-                GlobalVariable.NewGpsPosition = New GeoCoordinate(Convert.ToDouble(_listLat.Item(0)), Convert.ToDouble(_listLon.Item(0)))
+                PlannerData.RouteStart = New GeoCoordinate(Convert.ToDouble(_listLat.Item(0)), Convert.ToDouble(_listLon.Item(0)))
                 ' Latitudes and longitudes are always appended in pairs, so both lists have the
                 ' same count.
-                GlobalVariable.EndGpsPosition = New GeoCoordinate(Convert.ToDouble(_listLat.Item(_listLat.Count - 1)), Convert.ToDouble(_listLon.Item(_listLon.Count - 1)))
+                PlannerData.RouteEnd = New GeoCoordinate(Convert.ToDouble(_listLat.Item(_listLat.Count - 1)), Convert.ToDouble(_listLon.Item(_listLon.Count - 1)))
 
                 'Considere we put at least to point to the gpx file created
-                GlobalVariable.NbCoord = _listLat.Count
-                ReDim GlobalVariable.CoordLoad(0)
-                GlobalVariable.CoordLoad(0) = Convert.ToDouble(_listLat.Item(0))
+                PlannerData.WaypointCount = _listLat.Count
+                ReDim PlannerData.Latitudes(0)
+                PlannerData.Latitudes(0) = Convert.ToDouble(_listLat.Item(0))
 
                 WriteGPX(System.Windows.Forms.Application.StartupPath & "\Tmp\Column_route" & Num & ".gpx")
 
@@ -350,14 +350,14 @@ Public Class FrmSelectRoad
 
     Private Sub timer1_Tick(ByVal sender As Object, ByVal e As EventArgs) Handles timer1.Tick
         ' Nothing happens until an aircraft position has been set.
-        If GlobalVariable.AirplaneLatLon <> Nothing Then
+        If PlannerData.AirplaneLatLon <> Nothing Then
 
             Me.Show()
             btnValidate.Visible = False
             ' Old markers are never removed, so every 3000 ms tick adds a dot and the aircraft
             ' leaves a trail.
-            _layerPoints.AddPoint(GlobalVariable.AirplaneLatLon, 15.0F, SimpleColor.FromKnownColor(OsmSharp.UI.KnownColor.Black).Value)
-            _layerPoints.AddPoint(GlobalVariable.AirplaneLatLon, 7.0F, SimpleColor.FromKnownColor(OsmSharp.UI.KnownColor.Blue).Value)
+            _layerPoints.AddPoint(PlannerData.AirplaneLatLon, 15.0F, SimpleColor.FromKnownColor(OsmSharp.UI.KnownColor.Black).Value)
+            _layerPoints.AddPoint(PlannerData.AirplaneLatLon, 7.0F, SimpleColor.FromKnownColor(OsmSharp.UI.KnownColor.Blue).Value)
 
             ' The timer stops on the first tick whose selected player index equals the one seen on
             ' the previous tick. The first tick compares against the starting value 3.
@@ -379,14 +379,14 @@ Public Class FrmSelectRoad
         ' Show runs OnLoad, which creates the router and layers that DrawMap uses, so it must come
         ' before DrawMap.
         frm.Show()
-        GlobalVariable.Read_osmFile(osmLoad)
+        PlannerData.ReadOsmFile(osmLoad)
         frm.DrawMap()
     End Sub
 
     Public Sub DrawMap()
 
         btnValidate.Visible = False
-        mapControl1.MapCenter = GlobalVariable.NewGpsPosition
+        mapControl1.MapCenter = PlannerData.RouteStart
 
         _layerPoints.AddPoint(mapControl1.MapCenter, 15.0F, SimpleColor.FromKnownColor(OsmSharp.UI.KnownColor.Black).Value)
         _layerPoints.AddPoint(mapControl1.MapCenter, 7.0F, SimpleColor.FromKnownColor(OsmSharp.UI.KnownColor.Green).Value)
@@ -394,12 +394,12 @@ Public Class FrmSelectRoad
         Dim pointCenter As RouterPoint = _router.[Resolve](Vehicle.Car, mapControl1.MapCenter)
         points.Add(pointCenter)
 
-        Dim pointDestination As RouterPoint = _router.[Resolve](Vehicle.Car, GlobalVariable.EndGpsPosition)
+        Dim pointDestination As RouterPoint = _router.[Resolve](Vehicle.Car, PlannerData.RouteEnd)
 
         If pointDestination IsNot Nothing Then
             points.Add(pointDestination)
-            _layerPoints.AddPoint(GlobalVariable.EndGpsPosition, 15.0F, SimpleColor.FromKnownColor(OsmSharp.UI.KnownColor.Black).Value)
-            _layerPoints.AddPoint(GlobalVariable.EndGpsPosition, 7.0F, SimpleColor.FromKnownColor(OsmSharp.UI.KnownColor.Red).Value)
+            _layerPoints.AddPoint(PlannerData.RouteEnd, 15.0F, SimpleColor.FromKnownColor(OsmSharp.UI.KnownColor.Black).Value)
+            _layerPoints.AddPoint(PlannerData.RouteEnd, 7.0F, SimpleColor.FromKnownColor(OsmSharp.UI.KnownColor.Red).Value)
 
             ' try to solve the TSP.
             Dim genetic = New RouterTSPWrapper(Of RouterTSPAEXGenetic)(New RouterTSPAEXGenetic(), _router)
@@ -421,7 +421,7 @@ Public Class FrmSelectRoad
     Private Sub FrmSelectRoad_FormClosed(ByVal sender As Object, ByVal e As FormClosedEventArgs) Handles Me.FormClosed
         Me.mapControl1.Dispose()
         Me.Dispose(True)
-        FrmMain.UpdateRoadDisplay()
+        Main.RestoreMainForm()
     End Sub
 
 #End Region

@@ -9,7 +9,7 @@ Public Class Main
 
     Public Sub New()
         InitializeComponent()
-        ClsConfig.FrozenList()
+        PlannerData.FrozenList()
         If (Not System.IO.Directory.Exists(Application.StartupPath & "\Files\Download\Archive")) Then
             System.IO.Directory.CreateDirectory(Application.StartupPath & "\Files\Download\Archive")
         End If
@@ -59,7 +59,7 @@ Public Class Main
         End If
 
         pbx_bg = New Bitmap(My.Resources.bgypicture)
-        If (System.IO.Directory.Exists(ClsConfig.FxConfig_Write)) Then
+        If (System.IO.Directory.Exists(PlannerData.SimRoot)) Then
             ClsListObj.ReadFile(Application.StartupPath & "\listobj.txt")
         End If
 
@@ -68,10 +68,10 @@ Public Class Main
 
 
     Private Sub Main_Load(sender As Object, e As EventArgs)
-        ClsConfig.CurrentPath = Application.StartupPath
-        Dim ccpconfig As New clsConvoyFxConfig(Application.StartupPath & "\config.ini")
-        btnAddConvoy.Text = "Add Convoy in " + ClsConfig.SimType
-        btnAddFormation.Text = "Add Formation in " + ClsConfig.SimType
+        PlannerData.NavigatorSimDirectory = Application.StartupPath
+        Dim ccpconfig As New IniFile(Application.StartupPath & "\config.ini")
+        btnAddConvoy.Text = "Add Convoy in " + PlannerData.SimClientFoundSmall
+        btnAddFormation.Text = "Add Formation in " + PlannerData.SimClientFoundSmall
         SubChildMdiClient()
         label1.BackColor = SystemColors.ControlDarkDark
         label1.Text = "CCP : " + Application.ProductVersion.ToString()
@@ -81,18 +81,18 @@ Public Class Main
         pictureBox6.BackColor = SystemColors.ControlDarkDark
         pictureBox7.BackColor = SystemColors.ControlDarkDark
 
-        ClsConfig.PAFxConfig = New clsConvoyFxConfig(Application.StartupPath & "\PA.cfg")
+        PlannerData.Ini = New IniFile(Application.StartupPath & "\PA.cfg")
 
-        ClsConfig.LoadWayPoints()
-        If (ccpconfig.ReadValue("HTTPServer", "Active").ToString().ToLower() = "true") Then
-            ClsConfig.WebServer = True
-            ClsConfig.ShowWebServerWarning = True
+        PlannerData.ReadIniSections()
+        If (ccpconfig.GetValue("HTTPServer", "Active").ToString().ToLower() = "true") Then
+            PlannerData.WebServer = True
+            PlannerData.ShowWebServerWarning = True
         End If
 
-        If (ClsConfig.IsSimRunning() = False AndAlso ClsConfig.PathProcessName IsNot Nothing) Then
-            If (MessageBox.Show(ClsConfig.PathProcessName + " seems not running. Do you want to launch it ?", "Launch " + ClsConfig.PathProcessName, MessageBoxButtons.YesNo) = Windows.Forms.DialogResult.Yes) Then
+        If (PlannerData.IsSimRunning() = False AndAlso PlannerData.SimClientFound IsNot Nothing) Then
+            If (MessageBox.Show(PlannerData.SimClientFound + " seems not running. Do you want to launch it ?", "Launch " + PlannerData.SimClientFound, MessageBoxButtons.YesNo) = Windows.Forms.DialogResult.Yes) Then
 
-                ClsConfig.LaunchApp(ClsConfig.PathProcessName + ".exe")
+                PlannerData.StartSimProgram(PlannerData.SimClientFound + ".exe")
                 Me.Refresh()
                 System.Threading.Thread.Sleep(15000)
                 tmrWaitFSXTitleExist.Enabled = True
@@ -101,15 +101,15 @@ Public Class Main
         End If
 
 
-        If (ccpconfig.ReadValue("Mode", "AskAgain").ToString() <> "false") Then
+        If (ccpconfig.GetValue("Mode", "AskAgain").ToString() <> "false") Then
             Me.Hide()
-            Dim _Splash As New FrmSplash
+            Dim _Splash As New frmMode
             _Splash.ShowDialog()
             _Splash = Nothing
             Me.Show()
         End If
 
-        If (ClsConfig.PlayMode <> "Single" AndAlso NtpClient.SynchroTime() = 1) Then
+        If (PlannerData.PlayMode <> "Single" AndAlso TimeAdjuster.SyncWithNtpServer() = 1) Then
             MessageBox.Show("Unable to synchronize time of your PC with NTP Server. You can have synchro problem in multiplayer", "Warning", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
         End If
         AddHandler AutoUpdate.AutoUpdate.CheckForUpdateEvent, AddressOf AutoUpdate_CheckForUpdateEvent
@@ -142,7 +142,7 @@ Public Class Main
     ''' </summary>
     Private Sub btnConvoyPlanner_Click(sender As Object, e As EventArgs)
         Me.BackgroundImage = pbx_bg
-        If ClsConfig.Opened Then
+        If PlannerData.Opened Then
         Else
             txtnotimplemented.Visible = False
             Me.Height = 643
@@ -151,13 +151,13 @@ Public Class Main
             EnableBtnDlyConvoy(True)
             EnableNowFright(False)
         End If
-        ClsConfig.TypeVehicle = "GroundVehicle"
+        PlannerData.VehicleType = "GroundVehicle"
     End Sub
 
     Private Sub btnCarrierPlanner_Click(sender As Object, e As EventArgs)
         Me.BackgroundImage = pbx_bg
         txtnotimplemented.Visible = False
-        If ClsConfig.Opened Then
+        If PlannerData.Opened Then
         Else
             Me.Height = 643
             HideChilds()
@@ -166,7 +166,7 @@ Public Class Main
             EnableBtnDlyConvoy(False)
         End If
 
-        ClsConfig.TypeVehicle = "BoatVehicle"
+        PlannerData.VehicleType = "BoatVehicle"
     End Sub
 
     Private Sub btnMonitor_Click(sender As Object, e As EventArgs)
@@ -191,14 +191,14 @@ Public Class Main
     End Sub
 
     Private Sub btnCredits_Click(sender As Object, e As EventArgs)
-        If (Not ClsConfig.Opened) Then
+        If (Not PlannerData.Opened) Then
             Me.BackgroundImage = pbx_bg
             txtnotimplemented.Visible = False
             Me.Height = 642
             HideChilds()
             Dim pinvoke As Integer = CInt(richTextBox1.Handle)
-            SafeNativeMethods.GetWindowLong(pinvoke, -20)
-            SafeNativeMethods.SetWindowLong(pinvoke, -20, 32)
+            WindowApi.GetWindowLong(pinvoke, -20)
+            WindowApi.SetWindowLong(pinvoke, -20, 32)
             richTextBox1.Visible = True
             EnableNowFright(False)
             EnableBtnDlyConvoy(False)
@@ -220,7 +220,7 @@ Public Class Main
     Private Sub btnCreateRoute_Click(sender As Object, e As EventArgs)
         Me.BackgroundImage = Nothing
         HideChilds()
-        Dim frm As New FrmRoutePlanner
+        Dim frm As New frmAddRoute
         AddHandler frm.FormClosing, AddressOf FrmFSXatWarConvoyPlanner_FormClosing
         frm.MdiParent = Me
         frm.Show()
@@ -228,7 +228,7 @@ Public Class Main
 
     Private Sub btnDlyConvoy_Click(sender As Object, e As EventArgs)
         Me.BackgroundImage = Nothing
-        ClsConfig.TypeVehicle = "GroundVehicle"
+        PlannerData.VehicleType = "GroundVehicle"
         HideChilds()
         If (Not _OkMonitor) Then
             _FrmFSXatWarMonitoring.MdiParent = Me
@@ -236,7 +236,7 @@ Public Class Main
             _FrmFSXatWarMonitoring.Visible = False
             _OkMonitor = True
         End If
-        Dim frm As New FrmFSXatWarDownloader
+        Dim frm As New frmAddConvoy
         frm.MdiParent = Me
         frm.Show()
         _FrmFSXatWarMonitoring.distinctWaypoint = True
@@ -366,7 +366,7 @@ Public Class Main
         Me.BackgroundImage = Nothing
         txtnotimplemented.Visible = False
         HideChilds()
-        Dim frm As New FrmNavalNavPath
+        Dim frm As New frmAddNavalRoute
         frm.MdiParent = Me
         frm.Show()
 
@@ -376,14 +376,14 @@ Public Class Main
         Me.BackgroundImage = Nothing
         txtnotimplemented.Visible = False
         HideChilds()
-        Dim frm As New FrmTransportOnCarrier
+        Dim frm As New frmStartOnCarrier
         frm.MdiParent = Me
         frm.Show()
     End Sub
 
     Private Sub btnAddFormation_Click(sender As Object, e As EventArgs)
         Me.BackgroundImage = Nothing
-        ClsConfig.TypeVehicle = "BoatVehicle"
+        PlannerData.VehicleType = "BoatVehicle"
         txtnotimplemented.Visible = False
         HideChilds()
         If (Not _OkMonitor) Then
@@ -392,24 +392,31 @@ Public Class Main
             _FrmFSXatWarMonitoring.Visible = False
             _OkMonitor = True
         End If
-        Dim frm As New FrmFSXatWarDownloader
+        Dim frm As New frmAddConvoy
         frm.MdiParent = Me
         frm.Show()
         _FrmFSXatWarMonitoring.distinctWaypoint = True
 
     End Sub
 
+    ''' <summary>
+    ''' Puts back the background picture that Main clears when it opens a screen.
+    ''' </summary>
+    Public Sub RestoreMainForm()
+        Me.BackgroundImage = pbx_bg
+    End Sub
+
     Private Sub tmrWaitFSXTitleExist_Tick(sender As Object, e As EventArgs)
-        If (ClsConfig.IsSimRunning) Then
+        If (PlannerData.IsSimRunning) Then
             Me.Refresh()
-            If (ClsConfig.SimType = "FSX") Then
-                MaxFSX = SafeNativeMethods.FindWindow(Nothing, "Microsoft Flight Simulator X")
+            If (PlannerData.SimClientFoundSmall = "FSX") Then
+                MaxFSX = WindowApi.FindWindow(Nothing, "Microsoft Flight Simulator X")
             Else
-                MaxFSX = SafeNativeMethods.FindWindow(Nothing, "Lockheed Martin® Prepar3D® v2")
+                MaxFSX = WindowApi.FindWindow(Nothing, "Lockheed Martin® Prepar3D® v2")
             End If
 
             If (MaxFSX <> 0) Then
-                PlayerFSXHandle = SafeNativeMethods.FindWindowEx(New IntPtr(MaxFSX), IntPtr.Zero, "FS98CHILD", "Cockpit virtuel - Vue 00")
+                PlayerFSXHandle = WindowApi.FindWindowEx(New IntPtr(MaxFSX), IntPtr.Zero, "FS98CHILD", "Cockpit virtuel - Vue 00")
                 If (PlayerFSXHandle <> IntPtr.Zero) Then
                     tmrWaitFSXTitleExist.Enabled = False
                 End If

@@ -9,24 +9,24 @@ Friend Class SimObjectTitleExporter
         ' An existing file at filePath is overwritten.
         Dim writer As New StreamWriter(filePath)
 
-        Dim boatFiles As String() = Directory.GetFiles(rxKwJ.XRHEc & "\Simobjects\Boats\", "sim.cfg", SearchOption.AllDirectories)
+        Dim boatFiles As String() = Directory.GetFiles(PlannerData.SimRoot & "\Simobjects\Boats\", "sim.cfg", SearchOption.AllDirectories)
         For Each boatFile As String In boatFiles
-            Dim boatConfig As New OftJt(boatFile)
+            Dim boatConfig As New IniFile(boatFile)
             ' StartsWith is case-sensitive, so only lowercase "fltsim." sections are listed.
-            For Each section As String In boatConfig.mKYEx().Where(Function(sectionName) sectionName.StartsWith("fltsim."))
+            For Each section As String In boatConfig.GetSections().Where(Function(sectionName) sectionName.StartsWith("fltsim."))
 
-                writer.Write(boatConfig.MRceJ(section, "title").ToString() & vbNewLine)
+                writer.Write(boatConfig.GetValue(section, "title").ToString() & vbNewLine)
 
             Next
         Next
 
-        Dim vehicleFiles As String() = Directory.GetFiles(rxKwJ.XRHEc & "\Simobjects\GroundVehicles\", "sim.cfg", SearchOption.AllDirectories)
+        Dim vehicleFiles As String() = Directory.GetFiles(PlannerData.SimRoot & "\Simobjects\GroundVehicles\", "sim.cfg", SearchOption.AllDirectories)
 
         For Each vehicleFile As String In vehicleFiles
-            Dim vehicleConfig As New OftJt(vehicleFile)
-            For Each section As String In vehicleConfig.mKYEx().Where(Function(sectionName) sectionName.StartsWith("fltsim."))
+            Dim vehicleConfig As New IniFile(vehicleFile)
+            For Each section As String In vehicleConfig.GetSections().Where(Function(sectionName) sectionName.StartsWith("fltsim."))
 
-                writer.Write(vehicleConfig.MRceJ(section, "title").ToString() & vbNewLine)
+                writer.Write(vehicleConfig.GetValue(section, "title").ToString() & vbNewLine)
 
             Next
         Next

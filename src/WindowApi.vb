@@ -8,10 +8,18 @@ Friend Class WindowApi
 	''' With GWL_EXSTYLE, this replaces the whole extended style, so OR new bits into the
 	''' GetWindowLong result rather than writing a flag alone.
 	''' </summary>
-	Public Declare Function SetWindowLong Lib "user32" Alias "SetWindowLongA" (ByVal hWnd As Integer, ByVal nIndex As Integer, ByVal dwNewLong As Integer) As Integer
-	Public Declare Function GetWindowLong Lib "user32" Alias "GetWindowLongA" (ByVal hWnd As Integer, ByVal nIndex As Integer) As Integer
-	Public Declare Function FindWindowEx Lib "user32.dll"  Alias "FindWindowEx"(ByVal hwndParent As IntPtr, ByVal hwndChildAfter As IntPtr, ByVal lpszClass As String, ByVal lpszWindow As String) As IntPtr
-	Public Declare Function FindWindow Lib "User32.dll"  Alias "FindWindow"(ByVal lpClassName As String, ByVal lpWindowName As String) As Integer
+	Public Shared Function SetWindowLong(ByVal hWnd As Integer, ByVal nIndex As Integer, ByVal dwNewLong As Integer) As Integer
+		Return WinApiStandIn.User32.SetWindowLong(hWnd, nIndex, dwNewLong)
+	End Function
+	Public Shared Function GetWindowLong(ByVal hWnd As Integer, ByVal nIndex As Integer) As Integer
+		Return WinApiStandIn.User32.GetWindowLong(hWnd, nIndex)
+	End Function
+	Public Shared Function FindWindowEx(ByVal hwndParent As IntPtr, ByVal hwndChildAfter As IntPtr, ByVal lpszClass As String, ByVal lpszWindow As String) As IntPtr
+		Return WinApiStandIn.User32.FindWindowEx(hwndParent, hwndChildAfter, lpszClass, lpszWindow)
+	End Function
+	Public Shared Function FindWindow(ByVal lpClassName As String, ByVal lpWindowName As String) As Integer
+		Return WinApiStandIn.User32.FindWindow(lpClassName, lpWindowName)
+	End Function
 	Public Declare Function SendMessage Lib "user32.dll"  Alias "SendMessage"(ByVal hWnd As Integer, ByVal wMsg As UInteger, ByVal wParam As Integer, ByVal lParam As Integer) As Integer
 	Public Declare Function SetForegroundWindow Lib "user32.dll"  Alias "SetForegroundWindow"(ByVal hWnd As Integer) As Integer
 	

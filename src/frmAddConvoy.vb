@@ -11,7 +11,7 @@ Public Class frmAddConvoy
     Private connected As Boolean
     Private connectAttempts As Integer
 
-    Dim iniFile As New OftJt(Application.StartupPath & "\config.ini")
+    Dim iniFile As New IniFile(Application.StartupPath & "\config.ini")
     Dim archivePath As String = Application.StartupPath & "\Files\Download\Archive\"
     Dim missionsPath As String = Application.StartupPath & "\Missions\"
     Dim extractPath As String = Application.StartupPath & "\Missions\"
@@ -30,28 +30,28 @@ Public Class frmAddConvoy
 
         SetLabel()
 
-        If rxKwJ.pKLXM = "Server" Then
+        If PlannerData.PlayMode = "Server" Then
             tabPage1.Text = "Server Files"
             btnImport.Visible = True
 
-            If FPwyP.feVzu(tabPage2) Then
-                FPwyP.jRPqj(tabPage2)
+            If TabPageExtensions.IsInTabControl(tabPage2) Then
+                TabPageExtensions.RemoveFromTabControl(tabPage2)
             End If
         End If
 
 
-        If rxKwJ.pKLXM = "Client" Then
+        If PlannerData.PlayMode = "Client" Then
             tabPage2.Text = "Get Sever Files"
-            If FPwyP.feVzu(tabPage1) Then
-                FPwyP.jRPqj(tabPage1)
+            If TabPageExtensions.IsInTabControl(tabPage1) Then
+                TabPageExtensions.RemoveFromTabControl(tabPage1)
             End If
         End If
 
 
-        If rxKwJ.pKLXM = "Single" Then
+        If PlannerData.PlayMode = "Single" Then
             tabPage1.Text = "Single User"
-            If FPwyP.feVzu(tabPage2) Then
-                FPwyP.jRPqj(tabPage2)
+            If TabPageExtensions.IsInTabControl(tabPage2) Then
+                TabPageExtensions.RemoveFromTabControl(tabPage2)
             End If
         End If
 
@@ -67,7 +67,7 @@ Public Class frmAddConvoy
         dateTimePicker2.Text = "00:00:00"
 
 
-        If rxKwJ.pDOkg = "GroundVehicle" Then
+        If PlannerData.VehicleType = "GroundVehicle" Then
             label8.Text = "Choose Ground Convoy (*.col) :"
             label1.Text = "Choose Ground Route (*.gpx) :"
             label4.Text = "Choose Convoi and Route (*.oob.xml) :"
@@ -83,17 +83,17 @@ Public Class frmAddConvoy
     Private Sub Button1_Click(ByVal sender As Object, ByVal e As EventArgs)
 
         OpenFileDialog1.FileName = ""
-        If rxKwJ.pDOkg = "BoatVehicle" Then
+        If PlannerData.VehicleType = "BoatVehicle" Then
             OpenFileDialog1.InitialDirectory = Application.StartupPath & "\Columns\Boat"
         End If
-        If rxKwJ.pDOkg = "GroundVehicle" Then
+        If PlannerData.VehicleType = "GroundVehicle" Then
             OpenFileDialog1.InitialDirectory = Application.StartupPath & "\Columns\Ground"
         End If
         OpenFileDialog1.Filter = "col files (*.col)|*.col"
         Dim result As DialogResult = OpenFileDialog1.ShowDialog()
         If result = DialogResult.OK Then
 
-            Call rxKwJ.gJVIZ(OpenFileDialog1.FileName)
+            Call PlannerData.LoadFile(OpenFileDialog1.FileName)
 
             txtConvoy.Text = OpenFileDialog1.FileName
             txtConvoyRoute.Text = ""
@@ -106,17 +106,17 @@ Public Class frmAddConvoy
     Private Sub Button2_Click(ByVal sender As Object, ByVal e As EventArgs)
 
         OpenFileDialog1.FileName = ""
-        If rxKwJ.pDOkg = "BoatVehicle" Then
+        If PlannerData.VehicleType = "BoatVehicle" Then
             OpenFileDialog1.InitialDirectory = Application.StartupPath & "\Routes\Boat"
         End If
-        If rxKwJ.pDOkg = "GroundVehicle" Then
+        If PlannerData.VehicleType = "GroundVehicle" Then
             OpenFileDialog1.InitialDirectory = Application.StartupPath & "\Routes\Ground"
         End If
         OpenFileDialog1.Filter = "GPX files (*.gpx)|*.gpx"
         Dim result As DialogResult = OpenFileDialog1.ShowDialog()
         If result = DialogResult.OK Then
 
-            Call rxKwJ.gJVIZ(OpenFileDialog1.FileName)
+            Call PlannerData.LoadFile(OpenFileDialog1.FileName)
 
             txtRoute.Text = OpenFileDialog1.FileName
             txtConvoyRoute.Text = ""
@@ -129,17 +129,17 @@ Public Class frmAddConvoy
     Private Sub Button3_Click(ByVal sender As Object, ByVal e As EventArgs)
 
         OpenFileDialog1.FileName = ""
-        If rxKwJ.pDOkg = "BoatVehicle" Then
+        If PlannerData.VehicleType = "BoatVehicle" Then
             OpenFileDialog1.InitialDirectory = Application.StartupPath & "\Column_Route\Boat"
         End If
-        If rxKwJ.pDOkg = "GroundVehicle" Then
+        If PlannerData.VehicleType = "GroundVehicle" Then
             OpenFileDialog1.InitialDirectory = Application.StartupPath & "\Column_Route\Ground"
         End If
         OpenFileDialog1.Filter = "OOB.xml files (*oob.xml)|*.oob.xml"
         Dim result As DialogResult = OpenFileDialog1.ShowDialog()
         If result = DialogResult.OK Then
 
-            Call rxKwJ.gJVIZ(OpenFileDialog1.FileName)
+            Call PlannerData.LoadFile(OpenFileDialog1.FileName)
 
             txtConvoyRoute.Text = OpenFileDialog1.FileName
             txtRoute.Text = ""
@@ -161,9 +161,9 @@ Public Class frmAddConvoy
             Exit Sub
         End If
 
-        If rxKwJ.pKLXM = "Server" Then
-            rxKwJ.BSZbO = True
-            rxKwJ.QUzpR = True
+        If PlannerData.PlayMode = "Server" Then
+            PlannerData.AutoSpawn = True
+            PlannerData.AutoStart = True
         End If
 
 
@@ -176,18 +176,18 @@ Public Class frmAddConvoy
                 If File.Exists(f) Then
                     If MessageBox.Show("File " & f & "already exists. Do you want to replace it ?", "Confirm replace", MessageBoxButtons.YesNo) = DialogResult.Yes Then
                         File.Copy(txtConvoyRoute.Text, f, True)
-                        rxKwJ.pymsL = dateTimePicker1.Value.ToString("HH:mm:ss")
+                        PlannerData.StartTime = dateTimePicker1.Value.ToString("HH:mm:ss")
                         ' Two passes strip the double extension, e.g. "Tanks.oob.xml" gives
                         ' "Tanks.oob" and then "Tanks".
-                        rxKwJ.cyIFk = Path.GetFileNameWithoutExtension(Path.GetFileNameWithoutExtension(txtConvoyRoute.Text))
+                        PlannerData.SelectedFileName = Path.GetFileNameWithoutExtension(Path.GetFileNameWithoutExtension(txtConvoyRoute.Text))
 
-                        If rxKwJ.pDOkg = "BoatVehicle" Then
+                        If PlannerData.VehicleType = "BoatVehicle" Then
                             ' Names are added to LwCZm only for boat formations.
-                            rxKwJ.LwCZm.Add(rxKwJ.cyIFk)
+                            PlannerData.FormationNames.Add(PlannerData.SelectedFileName)
                         End If
 
-                        rxKwJ.gOkQU = True
-                        rxKwJ.ffMHT = True
+                        PlannerData.RouteSaved = True
+                        PlannerData.RouteChanged = True
                         ' btnAdd.Enabled doubles as the "not yet added" flag: FormClosing and
                         ' IsAddPending both read it.
                         btnAdd.Enabled = False
@@ -197,15 +197,15 @@ Public Class frmAddConvoy
                     End If
                 Else
                     File.Copy(txtConvoyRoute.Text, f)
-                    rxKwJ.pymsL = dateTimePicker1.Value.ToString("HH:mm:ss")
-                    rxKwJ.cyIFk = Path.GetFileNameWithoutExtension(Path.GetFileNameWithoutExtension(txtConvoyRoute.Text))
+                    PlannerData.StartTime = dateTimePicker1.Value.ToString("HH:mm:ss")
+                    PlannerData.SelectedFileName = Path.GetFileNameWithoutExtension(Path.GetFileNameWithoutExtension(txtConvoyRoute.Text))
 
-                    If rxKwJ.pDOkg = "BoatVehicle" Then
-                        rxKwJ.LwCZm.Add(rxKwJ.cyIFk)
+                    If PlannerData.VehicleType = "BoatVehicle" Then
+                        PlannerData.FormationNames.Add(PlannerData.SelectedFileName)
                     End If
 
-                    rxKwJ.gOkQU = True
-                    rxKwJ.ffMHT = True
+                    PlannerData.RouteSaved = True
+                    PlannerData.RouteChanged = True
                     btnAdd.Enabled = False
                 End If
             Else
@@ -220,23 +220,23 @@ Public Class frmAddConvoy
             f = Application.StartupPath & "\tmp\" & txtConvoyName.Text & ".oob.xml"
             If File.Exists(Application.StartupPath & "\tmp\" & txtConvoyName.Text & ".oob.xml") Then
                 If MessageBox.Show("File " & f & "already exists. Do you want to replace it ?", "Confirm replace", MessageBoxButtons.YesNo) = DialogResult.Yes Then
-                    ' The copies below read f, so they succeed only if f exists once rxKwJ.vzbVa
+                    ' The copies below read f, so they succeed only if f exists once PlannerData.WriteUnitsXml
                     ' returns.
-                    rxKwJ.vzbVa(f)
-                    rxKwJ.pymsL = dateTimePicker1.Value.ToString("HH:mm:ss")
-                    rxKwJ.cyIFk = txtConvoyName.Text
+                    PlannerData.WriteUnitsXml(f)
+                    PlannerData.StartTime = dateTimePicker1.Value.ToString("HH:mm:ss")
+                    PlannerData.SelectedFileName = txtConvoyName.Text
 
-                    If rxKwJ.pDOkg = "BoatVehicle" Then
+                    If PlannerData.VehicleType = "BoatVehicle" Then
                         File.Copy(f, Application.StartupPath & "\Column_Route\Boat\" & txtConvoyName.Text & ".oob.xml", True)
-                        rxKwJ.LwCZm.Add(txtConvoyName.Text)
+                        PlannerData.FormationNames.Add(txtConvoyName.Text)
                     End If
 
-                    If rxKwJ.pDOkg = "GroundVehicle" Then
+                    If PlannerData.VehicleType = "GroundVehicle" Then
                         File.Copy(f, Application.StartupPath & "\Column_Route\Ground\" & txtConvoyName.Text & ".oob.xml", True)
                     End If
 
-                    rxKwJ.gOkQU = True
-                    rxKwJ.ffMHT = True
+                    PlannerData.RouteSaved = True
+                    PlannerData.RouteChanged = True
                     btnAdd.Enabled = False
 
                 Else
@@ -244,23 +244,23 @@ Public Class frmAddConvoy
                 End If
             Else
 
-                rxKwJ.vzbVa(f)
-                rxKwJ.pymsL = dateTimePicker1.Value.ToString("HH:mm:ss")
-                rxKwJ.cyIFk = txtConvoyName.Text
+                PlannerData.WriteUnitsXml(f)
+                PlannerData.StartTime = dateTimePicker1.Value.ToString("HH:mm:ss")
+                PlannerData.SelectedFileName = txtConvoyName.Text
 
-                If rxKwJ.pDOkg = "BoatVehicle" Then
+                If PlannerData.VehicleType = "BoatVehicle" Then
                     ' Without the overwrite flag, File.Copy throws IOException if this name
                     ' already exists under Column_Route, even though no tmp file existed.
                     File.Copy(f, Application.StartupPath & "\Column_Route\Boat\" & txtConvoyName.Text & ".oob.xml")
-                    rxKwJ.LwCZm.Add(txtConvoyName.Text)
+                    PlannerData.FormationNames.Add(txtConvoyName.Text)
                 End If
 
-                If rxKwJ.pDOkg = "GroundVehicle" Then
+                If PlannerData.VehicleType = "GroundVehicle" Then
                     File.Copy(f, Application.StartupPath & "\Column_Route\Ground\" & txtConvoyName.Text & ".oob.xml")
                 End If
 
-                rxKwJ.gOkQU = True
-                rxKwJ.ffMHT = True
+                PlannerData.RouteSaved = True
+                PlannerData.RouteChanged = True
                 btnAdd.Enabled = False
             End If
         Else
@@ -295,7 +295,7 @@ Public Class frmAddConvoy
 
     Private Sub FrmAddConvoy_FormClosed(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosedEventArgs)
         Me.Dispose(True)
-        bbJvs.XgDHa()
+        MemoryHelper.FlushMemory()
     End Sub
 
 
@@ -325,12 +325,12 @@ Public Class frmAddConvoy
 
     Private Sub SetLabel()
 
-        If rxKwJ.pDOkg = "BoatVehicle" Then
+        If PlannerData.VehicleType = "BoatVehicle" Then
             label8.Text = "Choose Formation :"
             label6.Text = "Enter Formation Name :"
             label4.Text = "Choose Formation"
         End If
-        If rxKwJ.pDOkg = "GroundVehicle" Then
+        If PlannerData.VehicleType = "GroundVehicle" Then
             label8.Text = "Choose Convoy :"
             label6.Text = "Enter Convoy Name :"
             label4.Text = "Choose Convoi"
@@ -347,8 +347,8 @@ Public Class frmAddConvoy
 
     Private Sub TabControl1_SelectedIndexChanged(sender As Object, e As EventArgs)
         ' Values are reloaded from config.ini on every tab switch, replacing whatever was typed.
-        txtServerIP.Text = iniFile.MRceJ("HTTPClient", "IP").ToString
-        txtPort.Text = iniFile.MRceJ("HTTPClient", "Port").ToString
+        txtServerIP.Text = iniFile.GetValue("HTTPClient", "IP").ToString
+        txtPort.Text = iniFile.GetValue("HTTPClient", "Port").ToString
 
     End Sub
 
@@ -394,8 +394,8 @@ Public Class frmAddConvoy
         If txtServerIP.Text <> "" AndAlso txtPort.Text <> "" Then
             ' The IP and port are saved to config.ini before the port is parsed, and a non-numeric
             ' port throws FormatException at Convert.ToInt32.
-            iniFile.fieVp("HTTPClient", "IP", txtServerIP.Text)
-            iniFile.fieVp("HTTPClient", "Port", txtPort.Text)
+            iniFile.WriteValue("HTTPClient", "IP", txtServerIP.Text)
+            iniFile.WriteValue("HTTPClient", "Port", txtPort.Text)
             serverIP = txtServerIP.Text
             serverPort = Convert.ToInt32(txtPort.Text)
 
@@ -509,10 +509,10 @@ Public Class frmAddConvoy
         Next
         ' PrfXu counts only the non-empty lines of Start_Hours.txt, matching the entries added to
         ' sZibu.
-        rxKwJ.PrfXu = convoyFiles.Count
-        rxKwJ.sZibu = New ArrayList
+        PlannerData.MissionConvoyCount = convoyFiles.Count
+        PlannerData.MissionConvoys = New ArrayList
         For Each col As String In convoyFiles
-            rxKwJ.sZibu.Add(col)
+            PlannerData.MissionConvoys.Add(col)
         Next
 
     End Sub

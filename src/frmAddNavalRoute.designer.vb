@@ -25,7 +25,7 @@ Partial Class frmAddNavalRoute
     Me.lablatlon = New System.Windows.Forms.Label()
     Me.gMapControl1 = New GMap.NET.WindowsForms.GMapControl()
     Me.label3 = New System.Windows.Forms.Label()
-    Me.listViewEx2 = New ListViewEx()
+    Me.listViewEx2 = New EditableListView()
     Me.btnItiDelete = New System.Windows.Forms.Button()
     Me.btnImpRoute = New System.Windows.Forms.Button()
     Me.btnSaveRoute = New System.Windows.Forms.Button()
@@ -217,7 +217,7 @@ Partial Class frmAddNavalRoute
   Friend WithEvents lablatlon As System.Windows.Forms.Label
   Friend WithEvents gMapControl1 As GMap.NET.WindowsForms.GMapControl
   Friend WithEvents label3 As System.Windows.Forms.Label
-  Friend WithEvents listViewEx2 As ListViewEx
+  Friend WithEvents listViewEx2 As EditableListView
   Friend WithEvents btnItiDelete As System.Windows.Forms.Button
   Friend WithEvents btnImpRoute As System.Windows.Forms.Button
   Friend WithEvents btnSaveRoute As System.Windows.Forms.Button

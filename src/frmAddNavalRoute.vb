@@ -47,10 +47,10 @@ Partial Public Class frmAddNavalRoute
     listViewEx2.Columns.Add("End Long", 125)
     listViewEx2.Columns.Add("Nbr Waypoints", 110)
     listViewEx2.DoubleClickActivation = True
-    listViewEx2.AddEditableCell(-1, 0)
-    listViewEx2.AddEditableCell(-1, 1)
-    listViewEx2.AddEditableCell(-1, 2)
-    listViewEx2.AddEditableCell(-1, 3)
+    listViewEx2.AssignTextBoxType(-1, 0)
+    listViewEx2.AssignTextBoxType(-1, 1)
+    listViewEx2.AssignTextBoxType(-1, 2)
+    listViewEx2.AssignTextBoxType(-1, 3)
     ' Placeholder row so the grid shows one empty line before any point is set.
     listViewEx2.Items.Add("")
     ' Keeps the coordinate label 300 px left of the map's right edge. Resize repeats this.
@@ -91,24 +91,24 @@ Partial Public Class frmAddNavalRoute
       listViewEx2.Items.Clear()
       overlay.Markers.Clear()
 
-      RouteTools.ResetRoute()
-      RouteTools.LoadGpx(openFileDialog1.FileName, "")
+      PlannerData.ResetWaypoints()
+      PlannerData.ReadGpx(openFileDialog1.FileName, "")
 
       ' Last index, not count, so the loop below runs 0 To waypointCount inclusive. Assumes the
       ' loaded route has at least one point.
-      waypointCount = RouteTools.RouteLatitudes.Length - 1
-      Dim lvi As New System.Windows.Forms.ListViewItem(RouteTools.RouteLatitudes(0).ToString(), 0)
+      waypointCount = PlannerData.Latitudes.Length - 1
+      Dim lvi As New System.Windows.Forms.ListViewItem(PlannerData.Latitudes(0).ToString(), 0)
 
-      lvi.SubItems.Add(RouteTools.RouteLongitudes(0).ToString())
-      lvi.SubItems.Add(RouteTools.RouteLatitudes(waypointCount).ToString())
-      lvi.SubItems.Add(RouteTools.RouteLongitudes(waypointCount).ToString())
+      lvi.SubItems.Add(PlannerData.Longitudes(0).ToString())
+      lvi.SubItems.Add(PlannerData.Latitudes(waypointCount).ToString())
+      lvi.SubItems.Add(PlannerData.Longitudes(waypointCount).ToString())
       lvi.SubItems.Add(waypointCount.ToString())
 
       listViewEx2.Items.Add(lvi)
 
       Dim B As PointLatLng
       For pointIndex As Integer = 0 To waypointCount Step 1
-        B = New PointLatLng(RouteTools.RouteLatitudes(pointIndex), RouteTools.RouteLongitudes(pointIndex))
+        B = New PointLatLng(PlannerData.Latitudes(pointIndex), PlannerData.Longitudes(pointIndex))
         ' First point green, last red, others blue. A one-point route (waypointCount 0) takes the
         ' first branch and shows green.
         If pointIndex = 0 Then
@@ -128,17 +128,17 @@ Partial Public Class frmAddNavalRoute
   Private Sub timer1_Tick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles timer1.Tick
     ' Acts once RouteStatus reports "Ended". It then clears the status and stops itself, so the
     ' list is rebuilt only once per finished route.
-    If RouteTools.StartPoint <> Nothing And RouteTools.EndPoint <> Nothing And RouteTools.RouteLatitudes IsNot Nothing And RouteTools.RouteStatus = "Ended" Then
+    If PlannerData.RouteStart <> Nothing And PlannerData.RouteEnd <> Nothing And PlannerData.Latitudes IsNot Nothing And PlannerData.LoadStatus = "Ended" Then
       listViewEx2.Items.Clear()
-      Dim lvi As New System.Windows.Forms.ListViewItem(RouteTools.StartPoint.Latitude.ToString(), 0)
-      lvi.SubItems.Add(RouteTools.StartPoint.Longitude.ToString())
-      lvi.SubItems.Add(RouteTools.EndPoint.Latitude.ToString())
-      lvi.SubItems.Add(RouteTools.EndPoint.Longitude.ToString())
-      lvi.SubItems.Add(RouteTools.RouteLatitudes.Length.ToString())
+      Dim lvi As New System.Windows.Forms.ListViewItem(PlannerData.RouteStart.Latitude.ToString(), 0)
+      lvi.SubItems.Add(PlannerData.RouteStart.Longitude.ToString())
+      lvi.SubItems.Add(PlannerData.RouteEnd.Latitude.ToString())
+      lvi.SubItems.Add(PlannerData.RouteEnd.Longitude.ToString())
+      lvi.SubItems.Add(PlannerData.Latitudes.Length.ToString())
       listViewEx2.Items.Add(lvi)
       Refresh()
-      RouteTools.WaypointCount = RouteTools.RouteLatitudes.Length
-      RouteTools.RouteStatus = ""
+      PlannerData.WaypointCount = PlannerData.Latitudes.Length
+      PlannerData.LoadStatus = ""
       timer1.Enabled = False
     End If
   End Sub
@@ -147,7 +147,7 @@ Partial Public Class frmAddNavalRoute
   Private Sub frmAddNavalRoute_FormClosed(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosedEventArgs) Handles MyBase.FormClosed
     ' Runs before the main form is restored, so this dialog's resources are released first.
     Dispose(True)
-    FormManager.RestoreMainForm()
+    Main.RestoreMainForm()
   End Sub
 
   Private Sub btnSaveRoute_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnSaveRoute.Click
@@ -218,14 +218,14 @@ Partial Public Class frmAddNavalRoute
   ''' step, so long legs with small spacing recurse deeply.
   ''' </summary>
   Private Sub AddIntermediatePoints(ByVal fromPoint As GeoCoordinate, ByVal toPoint As GeoCoordinate)
-    Dim azi1 As Double = RouteTools.Azimuth(fromPoint.Latitude, fromPoint.Longitude, toPoint.Latitude, toPoint.Longitude)
-    Dim p2 As GlobalCoordinates = RouteTools.Destination(fromPoint.Latitude, fromPoint.Longitude, azi1, waypointDistance * 1000)
+    Dim azi1 As Double = PlannerData.Azimuth(fromPoint.Latitude, fromPoint.Longitude, toPoint.Latitude, toPoint.Longitude)
+    Dim p2 As GlobalCoordinates = PlannerData.DestinationPoint(fromPoint.Latitude, fromPoint.Longitude, azi1, waypointDistance * 1000)
     lastPoint = New GeoCoordinate(p2.Latitude.Degrees, p2.Longitude.Degrees)
     latitudes.Append(String.Concat(p2.Latitude, ";"))
     longitudes.Append(String.Concat(p2.Longitude, ";"))
     ' The *1000 above is for Destination only. This comparison relies on Distance returning the
     ' same unit that waypointDistance is entered in.
-    If RouteTools.Distance(lastPoint, toPoint) > waypointDistance Then
+    If PlannerData.DistanceKm(lastPoint, toPoint) > waypointDistance Then
       AddIntermediatePoints(lastPoint, toPoint)
     End If
   End Sub
@@ -253,7 +253,7 @@ Partial Public Class frmAddNavalRoute
       If txtdist.Text <> "" Then waypointDistance = Convert.ToDouble(txtdist.Text)
 
       If lastPoint <> Nothing Then
-        pointDistance = RouteTools.Distance(lastPoint, newCoord)
+        pointDistance = PlannerData.DistanceKm(lastPoint, newCoord)
         If pointDistance > waypointDistance Then
           AddIntermediatePoints(lastPoint, newCoord)
         Else
@@ -349,15 +349,15 @@ Partial Public Class frmAddNavalRoute
     longitudes.Remove(longitudes.Length - 1, 1)
 
     cLatitude = latitudes.ToString()
-    RouteTools.RouteLatitudes = Array.ConvertAll(Of String, Double)(cLatitude.Split(";"c), AddressOf Double.Parse)
+    PlannerData.Latitudes = Array.ConvertAll(Of String, Double)(cLatitude.Split(";"c), AddressOf Double.Parse)
     cLongitude = longitudes.ToString()
-    RouteTools.RouteLongitudes = Array.ConvertAll(Of String, Double)(cLongitude.Split(";"c), AddressOf Double.Parse)
-    intIndex = RouteTools.RouteLatitudes.Length - 1
+    PlannerData.Longitudes = Array.ConvertAll(Of String, Double)(cLongitude.Split(";"c), AddressOf Double.Parse)
+    intIndex = PlannerData.Latitudes.Length - 1
 
-    RouteTools.StartPoint = New GeoCoordinate(RouteTools.RouteLatitudes(0), RouteTools.RouteLongitudes(0))
-    RouteTools.EndPoint = New GeoCoordinate(RouteTools.RouteLatitudes(intIndex), RouteTools.RouteLongitudes(intIndex))
+    PlannerData.RouteStart = New GeoCoordinate(PlannerData.Latitudes(0), PlannerData.Longitudes(0))
+    PlannerData.RouteEnd = New GeoCoordinate(PlannerData.Latitudes(intIndex), PlannerData.Longitudes(intIndex))
 
-    RouteTools.WaypointCount = RouteTools.RouteLatitudes.Length
+    PlannerData.WaypointCount = PlannerData.Latitudes.Length
 
     Dim I As Integer
 
@@ -373,8 +373,8 @@ Partial Public Class frmAddNavalRoute
     gpxBuilder.AppendLine("<trk>")
     gpxBuilder.AppendLine("<trkseg>")
     ' Every point is written, clicked and intermediate alike, in click order.
-    For I = 0 To RouteTools.RouteLatitudes.Count - 1 Step 1
-      gpxBuilder.AppendLine(String.Concat("<trkpt lat=""", RouteTools.RouteLatitudes(I), """ lon=""", RouteTools.RouteLongitudes(I), """/>"))
+    For I = 0 To PlannerData.Latitudes.Count - 1 Step 1
+      gpxBuilder.AppendLine(String.Concat("<trkpt lat=""", PlannerData.Latitudes(I), """ lon=""", PlannerData.Longitudes(I), """/>"))
     Next
     gpxBuilder.AppendLine("</trkseg>")
     gpxBuilder.AppendLine("</trk>")

@@ -22,7 +22,7 @@ Partial Class frmAddRoute
         Me.toolStripLabel1 = New System.Windows.Forms.ToolStripLabel()
         Me.groupBox1 = New System.Windows.Forms.GroupBox()
         Me.label3 = New System.Windows.Forms.Label()
-        Me.listViewItinerary = New ListViewEx()
+        Me.listViewItinerary = New EditableListView()
         Me.listViewLocation = New System.Windows.Forms.ListView()
         Me.label1 = New System.Windows.Forms.Label()
         Me.btnFindLoc = New System.Windows.Forms.Button()
@@ -307,7 +307,7 @@ Partial Class frmAddRoute
     Private contextMenuStrip1 As System.Windows.Forms.ContextMenuStrip
     Private defineAsSourceToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
     Private defineAsTargetToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
-    Private listViewItinerary As ListViewEx
+    Private listViewItinerary As EditableListView
     Private timer1 As System.Windows.Forms.Timer
     Private btnSaveRoute As System.Windows.Forms.Button
     Private SaveFileDialog1 As System.Windows.Forms.SaveFileDialog

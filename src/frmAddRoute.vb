@@ -36,11 +36,11 @@ Public Partial Class frmAddRoute
         Me.listViewItinerary.Columns.Add("End Long", 125)
         Me.listViewItinerary.Columns.Add("Nbr Waypoints", 110)
         Me.listViewItinerary.DoubleClickActivation = True
-        Me.listViewItinerary.AddEditableCell(-1, 0)
-        Me.listViewItinerary.AddEditableCell(-1, 1)
-        Me.listViewItinerary.AddEditableCell(-1, 2)
-        Me.listViewItinerary.AddEditableCell(-1, 3)
-        Me.listViewItinerary.AddEditableCell(-1, 4)
+        Me.listViewItinerary.AssignTextBoxType(-1, 0)
+        Me.listViewItinerary.AssignTextBoxType(-1, 1)
+        Me.listViewItinerary.AssignTextBoxType(-1, 2)
+        Me.listViewItinerary.AssignTextBoxType(-1, 3)
+        Me.listViewItinerary.AssignTextBoxType(-1, 4)
         ' This empty row gives Items(0) a single subitem, which Create checks to see that no start
         ' point has been chosen yet.
         Me.listViewItinerary.Items.Add("")
@@ -54,7 +54,7 @@ Public Partial Class frmAddRoute
         Me.listViewLocation.Columns.Add("Longitude", 90)
 
         btnSaveRoute.Enabled = False
-        textBox6.Text = baby.ReadValue("GroundMap", "LastMap").ToString
+        textBox6.Text = baby.GetValue("GroundMap", "LastMap").ToString
 
     End Sub
 #End Region
@@ -76,22 +76,22 @@ Public Partial Class frmAddRoute
                     End If
                 End If
                 btnSaveRoute.Enabled = True
-                GlobalVar.mapPath = textBox6.Text
+                PlannerData.MapPath = textBox6.Text
 
-                GlobalVar.First = New OsmSharp.Math.Geo.GeoCoordinate(Convert.ToDouble(listViewItinerary.Items(0).SubItems(0).Text), Convert.ToDouble(listViewItinerary.Items(0).SubItems(1).Text))
+                PlannerData.RouteStart = New OsmSharp.Math.Geo.GeoCoordinate(Convert.ToDouble(listViewItinerary.Items(0).SubItems(0).Text), Convert.ToDouble(listViewItinerary.Items(0).SubItems(1).Text))
                 Me.Cursor = Cursors.WaitCursor
 
-                GlobalVar.cntrIntercntry = str
+                PlannerData.CntrIntercntry = str
                 ' Clearing Second means the timer cannot fill the row from an earlier route's end
                 ' point. The Tick waits until Second is set again.
-                GlobalVar.Second = Nothing
+                PlannerData.RouteEnd = Nothing
                 Me.toolStripLabel1.Text = "Opening map. Please wait..."
                 Me.Refresh()
                 ' The timer polls every 500 ms and fills the row once the route status reads
                 ' "Ended".
                 timer1.Enabled = True
 
-                Dim f As New frmGpsRoute()
+                Dim f As New FrmSelectRoad()
                 f.MdiParent = Me.ParentForm
                 f.Show()
 
@@ -115,8 +115,8 @@ Public Partial Class frmAddRoute
     Private Sub btnItiDelete_Click(ByVal sender As Object, ByVal e As EventArgs)
         btnSaveRoute.Enabled = False
         listViewItinerary.Items.Clear()
-        GlobalVar.First = Nothing
-        GlobalVar.Second = Nothing
+        PlannerData.RouteStart = Nothing
+        PlannerData.RouteEnd = Nothing
     End Sub
 
     Private Sub btnImport_Click(ByVal sender As Object, ByVal e As EventArgs)
@@ -131,17 +131,17 @@ Public Partial Class frmAddRoute
 
         If dlgResult = Windows.Forms.DialogResult.OK Then
             listViewItinerary.Items.Clear()
-            GlobalVar.EraseRoute()
+            PlannerData.ResetWaypoints()
             If Path.GetExtension(OfdItinerary.FileName) = ".gpx" Then
-                GlobalVar.LoadGPX(OfdItinerary.FileName, "")
+                PlannerData.ReadGpx(OfdItinerary.FileName, "")
                 ' The start and end points are the first and last track points. For example, a
                 ' 120-point track gives an nbEle of 119.
-                Dim nbEle As Integer = GlobalVar.latArray.Length - 1
+                Dim nbEle As Integer = PlannerData.Latitudes.Length - 1
 
-                GlobalVar.First = New OsmSharp.Math.Geo.GeoCoordinate(GlobalVar.latArray(0), GlobalVar.longArray(0))
-                GlobalVar.Second = New OsmSharp.Math.Geo.GeoCoordinate(GlobalVar.latArray(nbEle), GlobalVar.longArray(nbEle))
+                PlannerData.RouteStart = New OsmSharp.Math.Geo.GeoCoordinate(PlannerData.Latitudes(0), PlannerData.Longitudes(0))
+                PlannerData.RouteEnd = New OsmSharp.Math.Geo.GeoCoordinate(PlannerData.Latitudes(nbEle), PlannerData.Longitudes(nbEle))
                 timer1.Enabled = True
-                GlobalVar.PathGpx = OfdItinerary.FileName
+                PlannerData.WaypointFile = OfdItinerary.FileName
             End If
         End If
 
@@ -152,25 +152,25 @@ Public Partial Class frmAddRoute
     Private Sub timer1_Tick(ByVal sender As Object, ByVal e As EventArgs)
         ' Every condition must hold at once. Status is then reset and the timer stops, so the row
         ' is built once per finished route.
-        If GlobalVar.First <> Nothing And GlobalVar.Second <> Nothing And Not GlobalVar.latArray Is Nothing And GlobalVar.Status = "Ended" Then
+        If PlannerData.RouteStart <> Nothing And PlannerData.RouteEnd <> Nothing And Not PlannerData.Latitudes Is Nothing And PlannerData.LoadStatus = "Ended" Then
             listViewItinerary.Items.Clear()
 
             ' If nbNode is 0, the track's point count is used instead.
-            If GlobalVar.nbNode = 0 Then
-                GlobalVar.nbNode = GlobalVar.latArray.Length
+            If PlannerData.WaypointCount = 0 Then
+                PlannerData.WaypointCount = PlannerData.Latitudes.Length
             End If
 
-            Dim sourceIti As ListViewItem = New ListViewItem(GlobalVar.First.Latitude.ToString, 0)
-            sourceIti.SubItems.Add(GlobalVar.First.Longitude.ToString)
-            sourceIti.SubItems.Add(GlobalVar.Second.Latitude.ToString)
-            sourceIti.SubItems.Add(GlobalVar.Second.Longitude.ToString)
+            Dim sourceIti As ListViewItem = New ListViewItem(PlannerData.RouteStart.Latitude.ToString, 0)
+            sourceIti.SubItems.Add(PlannerData.RouteStart.Longitude.ToString)
+            sourceIti.SubItems.Add(PlannerData.RouteEnd.Latitude.ToString)
+            sourceIti.SubItems.Add(PlannerData.RouteEnd.Longitude.ToString)
             ' The count shown is nbNode + 1. For example, with nbNode 0 and 50 track points the
             ' column shows 51.
-            sourceIti.SubItems.Add((GlobalVar.nbNode + 1).ToString)
+            sourceIti.SubItems.Add((PlannerData.WaypointCount + 1).ToString)
             listViewItinerary.Items.Add(sourceIti)
             toolStripLabel1.Text = ""
             Me.Refresh()
-            GlobalVar.Status = ""
+            PlannerData.LoadStatus = ""
             timer1.Enabled = False
 
         End If
@@ -194,7 +194,7 @@ Public Partial Class frmAddRoute
                 ConvertOsmToPbf(selectedFile)
             Else
                 textBox6.Text = OfdItinerary.FileName
-                GlobalVar.mapPath = OfdItinerary.FileName
+                PlannerData.MapPath = OfdItinerary.FileName
                 ' The path is remembered under GroundMap/LastMap and read back in Load.
                 baby.WriteValue("GroundMap", "LastMap", textBox6.Text)
             End If
@@ -261,7 +261,7 @@ Public Partial Class frmAddRoute
         ' Setting Text raises textBox6_TextChanged, which loads the region and the map centre from
         ' the .ini beside the map.
         textBox6.Text = reptOsm & "\" & FileName & ".pbf"
-        GlobalVar.mapPath = textBox6.Text
+        PlannerData.MapPath = textBox6.Text
         baby.WriteValue("GroundMap", "LastMap", textBox6.Text)
 
     End Sub
@@ -280,7 +280,7 @@ Public Partial Class frmAddRoute
         Try
             listViewLocation.Items.Clear()
             ' The map's region is appended after a comma to narrow the search to that country.
-            Dim Url As String = "http://maps.google.com/maps/api/geocode/xml?address=" & Me.txtLocation.Text & "," & GlobalVar.region & "&sensor=false"
+            Dim Url As String = "http://maps.google.com/maps/api/geocode/xml?address=" & Me.txtLocation.Text & "," & PlannerData.Region & "&sensor=false"
 
             Dim Req As WebRequest = WebRequest.Create(Url)
             'Read the response
@@ -317,7 +317,7 @@ Public Partial Class frmAddRoute
                             Dim sourceIti As ListViewItem = New ListViewItem(loc("lat").ToString(), 0)
                             sourceIti.SubItems.Add(loc("lng").ToString())
                             listViewItinerary.Items.Add(sourceIti)
-                            GlobalVar.First = New OsmSharp.Math.Geo.GeoCoordinate(Convert.ToDouble(loc("lat").ToString()), Convert.ToDouble(loc("lng").ToString()))
+                            PlannerData.RouteStart = New OsmSharp.Math.Geo.GeoCoordinate(Convert.ToDouble(loc("lat").ToString()), Convert.ToDouble(loc("lng").ToString()))
 
                         Next
                     End If
@@ -352,7 +352,7 @@ Public Partial Class frmAddRoute
         listViewItinerary.Items.Add(sourcelocation)
         txtLocation.Text = ""
         listViewLocation.Items.Clear()
-        GlobalVar.First = New OsmSharp.Math.Geo.GeoCoordinate(Convert.ToDouble(_latitude), Convert.ToDouble(_longitude))
+        PlannerData.RouteStart = New OsmSharp.Math.Geo.GeoCoordinate(Convert.ToDouble(_latitude), Convert.ToDouble(_longitude))
     End Sub
 
     Private Sub defineAsTargetToolStripMenuItem_Click(ByVal sender As Object, ByVal e As EventArgs)
@@ -388,8 +388,8 @@ Public Partial Class frmAddRoute
         Dim ini As New IniFile(iniMap)
         If File.Exists(iniMap) Then
             ' The region read here is appended to the geocoder query in LoadLocation.
-            GlobalVar.region = ini.ReadValue("General", "Country").ToString()
-            GlobalVar.MiddleMap = New OsmSharp.Math.Geo.GeoCoordinate(Convert.ToDouble(ini.ReadValue("General", "MiddleMapLat")), Convert.ToDouble(ini.ReadValue("General", "MiddleMapLon")))
+            PlannerData.Region = ini.GetValue("General", "Country").ToString()
+            PlannerData.MiddleMap = New OsmSharp.Math.Geo.GeoCoordinate(Convert.ToDouble(ini.GetValue("General", "MiddleMapLat")), Convert.ToDouble(ini.GetValue("General", "MiddleMapLon")))
         Else
             MessageBox.Show("Unable to find " + iniMap, "Error", MessageBoxButtons.OK, MessageBoxIcon.Error)
         End If
@@ -401,12 +401,12 @@ Public Partial Class frmAddRoute
 #Region "button option bottom "
     Private Sub frmSource_FormClosed(ByVal sender As Object, ByVal e As FormClosedEventArgs)
         Me.Dispose(True)
-        frmMain.updateStatusBar()
+        Main.RestoreMainForm()
     End Sub
 
     Private Sub btnSaveRoute_Click(ByVal sender As Object, ByVal e As EventArgs)
         ' A route must have at least two points, which means nbNode must be 1 or more.
-        If GlobalVar.nbNode + 1 >= 2 Then
+        If PlannerData.WaypointCount + 1 >= 2 Then
 
             Dim od As New SaveFileDialog()
             od.InitialDirectory = Application.StartupPath & "\Routes\Ground"
@@ -423,7 +423,7 @@ Public Partial Class frmAddRoute
                     Dim fil2 As String = od.FileName
                     ' Overwrite is True, so an existing file with the chosen name is replaced by
                     ' the route's GPX.
-                    File.Copy(GlobalVar.PathGpx, fil2, True)
+                    File.Copy(PlannerData.WaypointFile, fil2, True)
                 End If
                 ' Disabling Save before Close stops FormClosing from asking for confirmation.
                 btnSaveRoute.Enabled = False

@@ -1,5 +1,5 @@
 Partial Public Class frmMode
-    Private config As New OftJt(Application.StartupPath & "\config.ini")
+    Private config As New IniFile(Application.StartupPath & "\config.ini")
     ''' <summary>
     ''' Holds "Server", "Client" or "Single". Any other stored value is kept as read and matches no
     ''' branch.
@@ -27,43 +27,43 @@ Partial Public Class frmMode
     ''' AskAgain is passed only "false" here. Unticking the box passes nothing.
     ''' </summary>
     Private Sub btnValidate_Click(ByVal sender As Object, ByVal e As EventArgs)
-        config.fieVp("Mode", "Current", mode)
+        config.WriteValue("Mode", "Current", mode)
         If checkBox1.Checked Then
-            config.fieVp("Mode", "AskAgain", "false")
+            config.WriteValue("Mode", "AskAgain", "false")
         End If
 
         If mode = "Server" Then
-            rxKwJ.pKLXM = "Server"
-            config.fieVp("HTTPServer", "Active", "true")
+            PlannerData.PlayMode = "Server"
+            config.WriteValue("HTTPServer", "Active", "true")
             ' The Server IP from textBox4 is used for both the HTTP and CCP entries. Client mode
             ' does the same.
-            config.fieVp("HTTPServer", "IP", textBox4.Text)
-            config.fieVp("HTTPServer", "Port", textBox2.Text)
-            config.fieVp("CCPServer", "Active", "true")
-            config.fieVp("CCPServer", "IP", textBox4.Text)
-            config.fieVp("CCPServer", "Port", textBox1.Text)
-            config.fieVp("HTTPClient", "Active", "false")
-            config.fieVp("CCPClient", "Active", "false")
+            config.WriteValue("HTTPServer", "IP", textBox4.Text)
+            config.WriteValue("HTTPServer", "Port", textBox2.Text)
+            config.WriteValue("CCPServer", "Active", "true")
+            config.WriteValue("CCPServer", "IP", textBox4.Text)
+            config.WriteValue("CCPServer", "Port", textBox1.Text)
+            config.WriteValue("HTTPClient", "Active", "false")
+            config.WriteValue("CCPClient", "Active", "false")
         End If
 
         If mode = "Client" Then
-            rxKwJ.pKLXM = "Client"
-            config.fieVp("HTTPServer", "Active", "false")
-            config.fieVp("CCPServer", "Active", "false")
-            config.fieVp("HTTPClient", "Active", "true")
-            config.fieVp("HTTPClient", "IP", textBox4.Text)
-            config.fieVp("HTTPClient", "Port", textBox2.Text)
-            config.fieVp("CCPClient", "Active", "true")
-            config.fieVp("CCPClient", "IP", textBox4.Text)
-            config.fieVp("CCPClient", "Port", textBox1.Text)
+            PlannerData.PlayMode = "Client"
+            config.WriteValue("HTTPServer", "Active", "false")
+            config.WriteValue("CCPServer", "Active", "false")
+            config.WriteValue("HTTPClient", "Active", "true")
+            config.WriteValue("HTTPClient", "IP", textBox4.Text)
+            config.WriteValue("HTTPClient", "Port", textBox2.Text)
+            config.WriteValue("CCPClient", "Active", "true")
+            config.WriteValue("CCPClient", "IP", textBox4.Text)
+            config.WriteValue("CCPClient", "Port", textBox1.Text)
         End If
 
         If mode = "Single" Then
-            rxKwJ.pKLXM = "Single"
-            config.fieVp("HTTPServer", "Active", "false")
-            config.fieVp("CCPServer", "Active", "false")
-            config.fieVp("HTTPClient", "Active", "false")
-            config.fieVp("CCPClient", "Active", "false")
+            PlannerData.PlayMode = "Single"
+            config.WriteValue("HTTPServer", "Active", "false")
+            config.WriteValue("CCPServer", "Active", "false")
+            config.WriteValue("HTTPClient", "Active", "false")
+            config.WriteValue("CCPClient", "Active", "false")
         End If
 
         Dim currentForm As Form = Form.ActiveForm
@@ -74,7 +74,7 @@ Partial Public Class frmMode
     End Sub
 
     Private Sub frmMode_Load(ByVal sender As Object, ByVal e As EventArgs)
-        mode = config.MRceJ("Mode", "Current").ToString()
+        mode = config.GetValue("Mode", "Current").ToString()
         If mode = "Server" Then
             SetServerMode()
         End If
@@ -98,9 +98,9 @@ Partial Public Class frmMode
     ''' Only the other two buttons are cleared. The matching button's Checked state is left as is.
     ''' </summary>
     Private Sub SetServerMode()
-        textBox4.Text = config.MRceJ("HTTPServer", "IP").ToString()
-        textBox2.Text = config.MRceJ("HTTPServer", "Port").ToString()
-        textBox1.Text = config.MRceJ("CCPServer", "Port").ToString()
+        textBox4.Text = config.GetValue("HTTPServer", "IP").ToString()
+        textBox2.Text = config.GetValue("HTTPServer", "Port").ToString()
+        textBox1.Text = config.GetValue("CCPServer", "Port").ToString()
         radioButton2.Checked = False
         radioButton3.Checked = False
         mode = "Server"
@@ -108,9 +108,9 @@ Partial Public Class frmMode
     End Sub
 
     Private Sub SetClientMode()
-        textBox4.Text = config.MRceJ("HTTPClient", "IP").ToString()
-        textBox2.Text = config.MRceJ("HTTPClient", "Port").ToString()
-        textBox1.Text = config.MRceJ("CCPClient", "Port").ToString()
+        textBox4.Text = config.GetValue("HTTPClient", "IP").ToString()
+        textBox2.Text = config.GetValue("HTTPClient", "Port").ToString()
+        textBox1.Text = config.GetValue("CCPClient", "Port").ToString()
         radioButton1.Checked = False
         radioButton3.Checked = False
         mode = "Client"

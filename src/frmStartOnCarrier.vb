@@ -29,7 +29,7 @@ Partial Public Class frmStartOnCarrier
   Private sCarrierPath As String
   Private lstModeltitles As ArrayList
   Private gCarrierObjID As UInteger
-  Private gobjOOB As IniProfile
+  Private gobjOOB As IniFile
   Private gsimConnect As SimConnect
 
   Private fs As IntPtr = IntPtr.Zero
@@ -46,12 +46,12 @@ Partial Public Class frmStartOnCarrier
     ' The Me.InitializeComponent call is required for Windows Forms designer support.
     '
     Me.InitializeComponent()
-    InitGlobals()
+    PlannerData.FindSimulator()
 
     AddHandler gMapControl1.OnMarkerClick, AddressOf OnMarkerClick_Carrier
 
     ' The flag is reset on each new form, so only btnValidChoice_Click reports a chosen carrier.
-    gFlagCarrierReady = False
+    PlannerData.CarrierReady = False
     Me.Refresh()
   End Sub
 
@@ -64,15 +64,15 @@ Partial Public Class frmStartOnCarrier
     txtlat.Text = ""
     txtlon.Text = ""
     ''refresh data about default carrier
-    g_objCarriersCfg = New IniProfile(Application.StartupPath & "\PA.cfg")
+    PlannerData.Ini = New IniFile(Application.StartupPath & "\PA.cfg")
     'search for carrier folder path
-    Dim lstCarriers() As String = g_objCarriersCfg.GetSections
+    Dim lstCarriers() As String = PlannerData.Ini.GetSections
 
     If (lstCarriers IsNot Nothing) Then
       For Each strCarriers As String In lstCarriers
         ' A carrier is listed only when its folder under Simobjects\Boats exists; otherwise a
         ' warning names the carrier and the path.
-        sCarrierPath = g_strFSPath & "\Simobjects\Boats\" & g_objCarriersCfg.GetEntryValue(strCarriers, "path").ToString
+        sCarrierPath = PlannerData.SimRoot & "\Simobjects\Boats\" & PlannerData.Ini.GetValue(strCarriers, "path").ToString
         If IO.Directory.Exists(sCarrierPath) Then
           cmbCarrier.Items.Add(strCarriers)
         Else
@@ -83,7 +83,7 @@ Partial Public Class frmStartOnCarrier
       If cmbCarrier.Items.Count > 0 Then
         cmbCarrier.SelectedIndex = 0
       Else
-        MessageBox.Show("It seems there non referenced Carrier in " & g_strFSXData & " !", "Error", MessageBoxButtons.OK, MessageBoxIcon.Error)
+        MessageBox.Show("It seems there non referenced Carrier in " & PlannerData.Ini.FilePath & " !", "Error", MessageBoxButtons.OK, MessageBoxIcon.Error)
       End If
     End If
   End Sub
@@ -124,7 +124,7 @@ Partial Public Class frmStartOnCarrier
       lstLongitudes.Add(node("longitude").InnerText)
     Next
 
-    For Each str As String In g_lstAircraftsCodes
+    For Each str As String In PlannerData.IniSections
 
       Dim t() As String = CType(lstmodelName.ToArray(GetType(String)), String())
       Dim q As Integer = GetIndex(t, str)
@@ -217,7 +217,7 @@ Partial Public Class frmStartOnCarrier
 
     If cmbformation.Text = "None" Then
 
-      Dim sLines() As String = g_objCarriersCfg.GetEntryNames(cmbCarrier.Text)
+      Dim sLines() As String = PlannerData.Ini.GetKeys(cmbCarrier.Text)
       If (sLines IsNot Nothing) Then
         cmbPosition.Items.Clear()
         For Each sLine As String In sLines
@@ -257,7 +257,7 @@ Partial Public Class frmStartOnCarrier
     End If
 
     ''append group of boats
-    Dim sPositions() As String = g_objCarriersCfg.GetEntryNames(cmbCarrier.Text)
+    Dim sPositions() As String = PlannerData.Ini.GetKeys(cmbCarrier.Text)
     If (sPositions IsNot Nothing) Then
 
       For Each sLine As String In sPositions
@@ -295,7 +295,7 @@ Partial Public Class frmStartOnCarrier
   Private Sub cmbPosition_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs)
     ' The entry value is expected as "lat,lon,alt,heading". With fewer than four comma fields, the
     ' reads below throw IndexOutOfRangeException.
-    Dim strPosition As String = g_objCarriersCfg.GetEntryValue(cmbCarrier.Text, cmbPosition.Text).ToString
+    Dim strPosition As String = PlannerData.Ini.GetValue(cmbCarrier.Text, cmbPosition.Text).ToString
     Dim position() As String
     Dim p1, p2 As Point
     position = strPosition.Split(CChar(","))
@@ -383,10 +383,10 @@ Partial Public Class frmStartOnCarrier
     Me.gMapControl1.ShowCenter = False
 
     'Refresh the list of Ufos Carriers
-    If g_lstUFOCarrierAircrafts.Count > 0 Then
+    If PlannerData.FormationNames.Count > 0 Then
 
 
-      For Each fileStr As String In g_lstUFOCarrierAircrafts
+      For Each fileStr As String In PlannerData.FormationNames
         'add files name to combobox
         Me.cmbformation.Items.Add(fileStr)
       Next
@@ -455,7 +455,7 @@ Partial Public Class frmStartOnCarrier
     btnDisconnect.Enabled = False
     btnConnect.Enabled = True
     btnStartOnCarrier.Enabled = False
-    lblNotConnectedTo.Text = "Disconnected to " & g_strLegacyFSXSimParams
+    lblNotConnectedTo.Text = "Disconnected to " & PlannerData.SimName
     lblQuoted.BackColor = System.Drawing.Color.Red
 
     btnConnect.Visible = True
@@ -495,13 +495,13 @@ Partial Public Class frmStartOnCarrier
   Private Sub RefreshModelList()
     Dim strTitle As String = ""
     cmbModel.Items.Clear()
-    sCarrierPath = g_objCarriersCfg.GetEntryValue(cmbCarrier.Text, "path").ToString
-    gobjOOB = New IniProfile(g_strFSPath & "\Simobjects\Boats\" & sCarrierPath & "\sim.cfg")
+    sCarrierPath = PlannerData.Ini.GetValue(cmbCarrier.Text, "path").ToString
+    gobjOOB = New IniFile(PlannerData.SimRoot & "\Simobjects\Boats\" & sCarrierPath & "\sim.cfg")
     Dim lstSections() As String = gobjOOB.GetSections
 
     If lstSections IsNot Nothing Then
       For Each strSection As String In lstSections
-        strTitle = gobjOOB.GetEntryValue(strSection, "title").ToString
+        strTitle = gobjOOB.GetValue(strSection, "title").ToString
         ' This keeps titles that contain the carrier name or parse as a number, such as "68".
         If strTitle <> "" AndAlso (strTitle.Contains(cmbCarrier.Text) Or IsNumber(strTitle)) Then
           cmbModel.Items.Add(strTitle)
@@ -636,11 +636,11 @@ Partial Public Class frmStartOnCarrier
       btnValidChoice.Enabled = False
 
       'search for carrier folder path
-      Dim lstCarriers() As String = g_objCarriersCfg.GetSections
+      Dim lstCarriers() As String = PlannerData.Ini.GetSections
 
       If (lstCarriers IsNot Nothing) Then
         For Each strCarriers As String In lstCarriers
-          sCarrierPath = g_strFSPath & "\Simobjects\Boats\" & g_objCarriersCfg.GetEntryValue(strCarriers, "path").ToString
+          sCarrierPath = PlannerData.SimRoot & "\Simobjects\Boats\" & PlannerData.Ini.GetValue(strCarriers, "path").ToString
           If IO.Directory.Exists(sCarrierPath) Then
             cmbCarrier.Items.Add(strCarriers)
           Else
@@ -685,24 +685,24 @@ Partial Public Class frmStartOnCarrier
 
     ' The constructor resets this flag, so it stays False when the form closes in any other way,
     ' such as through Quit.
-    gFlagCarrierReady = True
+    PlannerData.CarrierReady = True
     ' Readers can take items from this list only by position, so the order must stay fixed: model,
     ' position, latitude, longitude, altitude, heading, bank, 0, 0, 1, distance, angle.
-    gGUitem = New ArrayList
+    PlannerData.CarrierStartItems = New ArrayList
 
-    gGUitem.Add(cmbModel.Text)
-    gGUitem.Add(cmbPosition.Text)
-    gGUitem.Add(gLatitudeUser)
-    gGUitem.Add(gLongitudeUser)
+    PlannerData.CarrierStartItems.Add(cmbModel.Text)
+    PlannerData.CarrierStartItems.Add(cmbPosition.Text)
+    PlannerData.CarrierStartItems.Add(gLatitudeUser)
+    PlannerData.CarrierStartItems.Add(gLongitudeUser)
     ' The start altitude is 0.1 above the stored deck altitude; for example, 20.0 becomes 20.1.
-    gGUitem.Add(gAltitudeCarrier + 0.1)
-    gGUitem.Add(gCarrierHeading)
-    gGUitem.Add(gCarrierInitPosStruct.Bank)
-    gGUitem.Add(0)
-    gGUitem.Add(0)
-    gGUitem.Add(1)
-    gGUitem.Add(gProxAirportDiffUserPlane)
-    gGUitem.Add(gheadingDiffUserPlane)
+    PlannerData.CarrierStartItems.Add(gAltitudeCarrier + 0.1)
+    PlannerData.CarrierStartItems.Add(gCarrierHeading)
+    PlannerData.CarrierStartItems.Add(gCarrierInitPosStruct.Bank)
+    PlannerData.CarrierStartItems.Add(0)
+    PlannerData.CarrierStartItems.Add(0)
+    PlannerData.CarrierStartItems.Add(1)
+    PlannerData.CarrierStartItems.Add(gProxAirportDiffUserPlane)
+    PlannerData.CarrierStartItems.Add(gheadingDiffUserPlane)
 
     Me.Close()
 

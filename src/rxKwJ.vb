@@ -841,6 +841,39 @@ Friend Class PlannerData
     Public Shared NavigatorSimDirectory As String = ""
     Public Shared DelayMin As String = "0"
     Public Shared DelayMax As String = "0"
+    Public Shared PlayMode As String = ""
+    Public Shared StartTime As String = ""
+    Public Shared FormationNames As ArrayList = New ArrayList()
+    Public Shared MissionConvoys As ArrayList = New ArrayList()
+    Public Shared MissionConvoyCount As Integer = 0
+    Public Shared CarrierReady As Boolean = False
+    Public Shared CarrierStartItems As ArrayList = New ArrayList()
+    Public Shared MapPath As String = ""
+    Public Shared Region As String = ""
+    Public Shared MiddleMap As GeoCoordinate = Nothing
+    Public Shared CntrIntercntry As String = ""
+    Public Shared AirplaneLatLon As GeoCoordinate = Nothing
+    Public Shared Opened As Boolean = False
+    Public Shared WebServer As Boolean = False
+    Public Shared ShowWebServerWarning As Boolean = False
+
+    ''' <summary>
+    ''' Takes the map that FrmSelectRoad opens next.
+    ''' </summary>
+    Public Shared Sub ReadOsmFile(ByVal osmPath As String)
+        MapPath = osmPath
+    End Sub
+
+    ''' <summary>
+    ''' Writes the titles of the simulator's objects to listobj.txt beside the program, the list
+    ''' that SimObjectExists reads.
+    ''' </summary>
+    Public Shared Sub FrozenList()
+        FindSimulator()
+        If System.IO.Directory.Exists(SimRoot) Then
+            SimObjectTitleExporter.ExportTitles(Application.StartupPath & "\listobj.txt")
+        End If
+    End Sub
 
 
 End Class
@@ -860,28 +893,28 @@ Public Class IniFile
     ''' <summary>
     ''' Returns the number of characters copied, not counting the terminating NUL.
     ''' </summary>
-    <System.Runtime.InteropServices.DllImport("kernel32", EntryPoint:="GetPrivateProfileString")> _
     Private Shared Function GetIniString(ByVal section As String, ByVal key As String, ByVal defaultValue As String, ByVal returnedString As System.Text.StringBuilder, ByVal size As Integer, ByVal fileName As String) As Integer
+        Return WinApiStandIn.Kernel32.GetPrivateProfileString(section, key, defaultValue, returnedString, size, fileName)
     End Function
 
     ''' <summary>
     ''' Passing 0 as the key marshals a null pointer, which makes the API return every key name in
     ''' the section.
     ''' </summary>
-    <System.Runtime.InteropServices.DllImport("kernel32", EntryPoint:="GetPrivateProfileString")> _
     Private Shared Function GetIniKeys(ByVal section As String, ByVal key As Integer, ByVal defaultValue As String, <System.Runtime.InteropServices.MarshalAs(System.Runtime.InteropServices.UnmanagedType.LPArray)> ByVal returnedBytes As Byte(), ByVal size As Integer, ByVal fileName As String) As Integer
+        Return WinApiStandIn.Kernel32.GetPrivateProfileString(section, key, defaultValue, returnedBytes, size, fileName)
     End Function
 
     ''' <summary>
     ''' Passing 0 as the section marshals a null pointer, which makes the API return every section
     ''' name in the file.
     ''' </summary>
-    <System.Runtime.InteropServices.DllImport("kernel32", EntryPoint:="GetPrivateProfileString")> _
     Private Shared Function GetIniSections(ByVal section As Integer, ByVal key As String, ByVal defaultValue As String, <System.Runtime.InteropServices.MarshalAs(System.Runtime.InteropServices.UnmanagedType.LPArray)> ByVal returnedBytes As Byte(), ByVal size As Integer, ByVal fileName As String) As Integer
+        Return WinApiStandIn.Kernel32.GetPrivateProfileString(section, key, defaultValue, returnedBytes, size, fileName)
     End Function
 
-    <System.Runtime.InteropServices.DllImport("kernel32.dll", EntryPoint:="WritePrivateProfileString")> _
     Private Shared Function WriteIniString(ByVal section As String, ByVal key As String, ByVal value As String, ByVal fileName As String) As Boolean
+        Return WinApiStandIn.Kernel32.WritePrivateProfileString(section, key, value, fileName)
     End Function
 
     Public Overloads Sub WriteValue(ByVal section As String, ByVal key As String, ByVal value As String)

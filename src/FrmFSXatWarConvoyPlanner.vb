@@ -9,7 +9,7 @@ Imports System.IO
 Imports System.Text
 Imports System.Collections.Specialized
 
-Partial Public Class trfhO
+Partial Public Class FrmFSXatWarConvoyPlanner
     Implements ReceiveSceneryChanged
     Dim i As Integer
     Dim selectedVehicles As StringCollection = New StringCollection()
@@ -35,13 +35,13 @@ Partial Public Class trfhO
         EventDistributor.Instance.RegisterComponent(Me)
         Dim renderSettings As New Renderer3DSettings
         renderSettings.ShowGrid = False
-        rxKwJ.yIQJP()
+        PlannerData.FindSimulator()
         ' With no path the constructor stops here, and the form opens with an empty tree.
-        If rxKwJ.XRHEc = "" Then
-            MessageBox.Show("Unable to find " & rxKwJ.aCISC & " path directory", "Error")
+        If PlannerData.SimRoot = "" Then
+            MessageBox.Show("Unable to find " & PlannerData.SimClientFound & " path directory", "Error")
             Exit Sub
         End If
-        BrowseDir(rxKwJ.XRHEc & "\Simobjects\GroundVehicles", treeView1.Nodes.Add("GroundVehicles"))
+        BrowseDir(PlannerData.SimRoot & "\Simobjects\GroundVehicles", treeView1.Nodes.Add("GroundVehicles"))
     End Sub
 
     Private Sub ToolsFrm_Load(sender As Object, e As EventArgs)
@@ -49,9 +49,9 @@ Partial Public Class trfhO
         listViewEx1.Columns.Add("Vehicle", 280)
         listViewEx1.Columns.Add("Speed", 55)
         listViewEx1.Columns.Add("Quantity", 65)
-        listViewEx1.muXOP = True
-        listViewEx1.fwIQI(-1, 2)
-        listViewEx1.fwIQI(-1, 3)
+        listViewEx1.FullRowEdit = True
+        listViewEx1.AssignTextBoxType(-1, 2)
+        listViewEx1.AssignTextBoxType(-1, 3)
         contextMenuStrip2.Items.Add("Filter FSX@War Simobjects", Nothing, AddressOf filteredFSXATWAR)
         contextMenuStrip2.Items.Add("Remove filter", Nothing, AddressOf allFSXObjects)
         txtdefspeed.Text = defaultSpeed
@@ -132,7 +132,7 @@ Partial Public Class trfhO
             Try
                 'on selectionne un camion du treeview
                 comboBox1.Items.Clear()
-                Dim renderDetailCfg As New OftJt(treeView1.SelectedNode.Tag.ToString & "\sim.cfg")
+                Dim renderDetailCfg As New IniFile(treeView1.SelectedNode.Tag.ToString & "\sim.cfg")
                 Dim hi As String = ""
                 Dim modelcoll As New ArrayList
                 If Not objectModel3D Is Nothing Then
@@ -142,7 +142,7 @@ Partial Public Class trfhO
                 ' step.
                 modelPaths.Clear()
                 textures.Clear()
-                Dim arr As String() = renderDetailCfg.mKYEx()
+                Dim arr As String() = renderDetailCfg.GetSections()
                 If Not arr Is Nothing Then
                     Dim item As String
                     For Each item In arr   'Show all vehicules path item
@@ -154,28 +154,28 @@ Partial Public Class trfhO
 
                             defaultSpeed = "0"
                             Dim model As String
-                            name = renderDetailCfg.MRceJ(item, "title").ToString
-                            model = renderDetailCfg.MRceJ(item, "model").ToString
-                            Dim texture As String = renderDetailCfg.MRceJ(item, "texture").ToString
-                            textures.Add(renderDetailCfg.MRceJ(item, "texture").ToString)
+                            name = renderDetailCfg.GetValue(item, "title").ToString
+                            model = renderDetailCfg.GetValue(item, "model").ToString
+                            Dim texture As String = renderDetailCfg.GetValue(item, "texture").ToString
+                            textures.Add(renderDetailCfg.GetValue(item, "texture").ToString)
                             ' DesignSpecs is one section for the whole folder, so every variant
                             ' yields the same speed. It replaces the value Select falls back to
                             ' when the speed box is empty.
-                            defaultSpeed = renderDetailCfg.MRceJ("DesignSpecs", "max_speed_mph").ToString  'Show the vehicules Max_speed 
+                            defaultSpeed = renderDetailCfg.GetValue("DesignSpecs", "max_speed_mph").ToString  'Show the vehicules Max_speed 
                             ' The model key names a subfolder: "desert" gives
                             ' "<folder>\model.desert\<normal>.mdl", and an empty key gives
                             ' "<folder>\model\<normal>.mdl". Here <normal> is the normal entry of
                             ' that folder's model.cfg.
                             If model <> "" Then
 
-                                Dim modelCfg As New OftJt(treeView1.SelectedNode.Tag.ToString & "\model." & model & "\model.cfg")
-                                hi = modelCfg.MRceJ("models", "normal").ToString()
+                                Dim modelCfg As New IniFile(treeView1.SelectedNode.Tag.ToString & "\model." & model & "\model.cfg")
+                                hi = modelCfg.GetValue("models", "normal").ToString()
                                 modelcoll.Add(hi)
                                 comboBox1.Items.Add(name)
                                 modelPaths.Add(treeView1.SelectedNode.Tag.ToString & "\model." & model & "\" & hi & ".mdl")
                             Else
-                                Dim modelCfg As New OftJt(treeView1.SelectedNode.Tag.ToString & "\model\model.cfg")
-                                hi = modelCfg.MRceJ("models", "normal").ToString()
+                                Dim modelCfg As New IniFile(treeView1.SelectedNode.Tag.ToString & "\model\model.cfg")
+                                hi = modelCfg.GetValue("models", "normal").ToString()
                                 modelcoll.Add(hi)
                                 comboBox1.Items.Add(name)
                                 modelPaths.Add(treeView1.SelectedNode.Tag.ToString & "\model\" & hi & ".mdl")
@@ -229,28 +229,28 @@ Partial Public Class trfhO
     End Sub
 
     Public Sub SaveColumn(ByVal strFilePath As String)
-        rxKwJ.TjEUb = 0
-        rxKwJ.NGtWC = New ArrayList
+        PlannerData.VehicleCount = 0
+        PlannerData.ModelNames = New ArrayList
 
         ' Each row is expanded Quantity times: rows A (2) and B (1) give A, A, B and a total of 3.
         ' A Quantity that is not an integer or is above 32767 throws.
         For z = 0 To listViewEx1.Items.Count - 1
             Dim quant As String = listViewEx1.Items(z).SubItems(3).Text
 
-            rxKwJ.TjEUb = rxKwJ.TjEUb + Convert.ToInt16(quant)
+            PlannerData.VehicleCount = PlannerData.VehicleCount + Convert.ToInt16(quant)
             For kh = 0 To Convert.ToInt32(quant) - 1
-                rxKwJ.NGtWC.Add(listViewEx1.Items(z).SubItems(1).Text)
+                PlannerData.ModelNames.Add(listViewEx1.Items(z).SubItems(1).Text)
             Next
         Next
         ' Min over an empty list throws, so at least one row must exist. A Speed that is not a
         ' whole number, such as 35.5, makes Integer.Parse throw.
         Dim minSpeed As Integer? = (From lvItem As ListViewItem In listViewEx1.Items Select Integer.Parse(lvItem.SubItems(2).Text)).Min()
-        rxKwJ.LPzmY = minSpeed.ToString
-        rxKwJ.vzbVa(strFilePath)
+        PlannerData.SpeedKts = minSpeed.ToString
+        PlannerData.WriteUnitsXml(strFilePath)
     End Sub
 
     Private Sub button1_Click(sender As Object, e As EventArgs)
-        If rxKwJ.fwHLy Is Nothing Then
+        If PlannerData.Latitudes Is Nothing Then
 
             MessageBox.Show("You must create a route before to save it.", "Error", MessageBoxButtons.OK, MessageBoxIcon.Error)
             Exit Sub
@@ -264,7 +264,7 @@ Partial Public Class trfhO
             }
             If sfd.ShowDialog() = DialogResult.OK Then
                 SaveColumn(sfd.FileName)
-                rxKwJ.gOkQU = True
+                PlannerData.RouteSaved = True
                 ' For "convoy.oob.xml", GetFileNameWithoutExtension gives "convoy.oob" and the
                 ' Replace leaves "convoy", the base name shared by the .gpx and .col paths.
                 Dim filename As String = Path.GetFileNameWithoutExtension(sfd.FileName).Replace(".oob", "")
@@ -274,7 +274,7 @@ Partial Public Class trfhO
                 ' Answering No here leaves before the .col file is checked or written.
                 If File.Exists(gpxPath) Then
                     If MessageBox.Show("File " & gpxPath & "already exists. Do you want to replace it ?", "Confirm replace", MessageBoxButtons.YesNo) = DialogResult.Yes Then
-                        File.Copy(rxKwJ.eawrO, gpxPath)
+                        File.Copy(PlannerData.WaypointFile, gpxPath)
                     Else
                         Exit Sub
                     End If
@@ -305,7 +305,7 @@ Partial Public Class trfhO
         For z = 0 To listViewEx1.Items.Count - 1
             Dim quant As String = listViewEx1.Items(z).SubItems(3).Text
 
-            rxKwJ.TjEUb = rxKwJ.TjEUb + Convert.ToInt16(quant)
+            PlannerData.VehicleCount = PlannerData.VehicleCount + Convert.ToInt16(quant)
             For kh = 0 To Convert.ToInt32(quant) - 1
                 gpxStringBuilder.Append("<GroundUnitCool>" & Environment.NewLine)
                 gpxStringBuilder.Append("<modelName>" & listViewEx1.Items(z).SubItems(1).Text & "</modelName>" & Environment.NewLine)
@@ -321,21 +321,21 @@ Partial Public Class trfhO
     End Sub
 
     Private Sub button2_Click(sender As Object, e As EventArgs)
-        rxKwJ.TjEUb = 0
-        rxKwJ.NGtWC = New ArrayList
+        PlannerData.VehicleCount = 0
+        PlannerData.ModelNames = New ArrayList
 
         For z = 0 To listViewEx1.Items.Count - 1
             Dim quant As String = listViewEx1.Items(z).SubItems(3).Text
 
-            rxKwJ.TjEUb = rxKwJ.TjEUb + Convert.ToInt16(quant)
+            PlannerData.VehicleCount = PlannerData.VehicleCount + Convert.ToInt16(quant)
             For kh = 0 To Convert.ToInt32(quant) - 1
-                rxKwJ.NGtWC.Add(listViewEx1.Items(z).SubItems(1).Text)
+                PlannerData.ModelNames.Add(listViewEx1.Items(z).SubItems(1).Text)
             Next
         Next
         Dim y As New List(Of Integer)
         ' NGtWC is filled exactly as SaveColumn fills it before YbnMr is called. Each returned
         ' value is shown in its own box.
-        y = rxKwJ.YbnMr()
+        y = PlannerData.ShuffledVehicleOrder()
         If y IsNot Nothing Then
             For Each ll In y
                 MessageBox.Show(ll.ToString)
@@ -346,7 +346,7 @@ Partial Public Class trfhO
     Private Sub ToolsFrm_FormClosed(sender As Object, e As FormClosedEventArgs)
         objectRenderer.Dispose()
         Dispose(True)
-        bbJvs.XgDHa()
+        MemoryHelper.FlushMemory()
     End Sub
 
     Private Sub ToolsFrm_FormClosing(sender As Object, e As FormClosingEventArgs)
@@ -385,8 +385,8 @@ Partial Public Class trfhO
             If txtmax.Text = "" Then
                 txtmax.Text = "30"
             End If
-            rxKwJ.FJMAO = txtmin.Text
-            rxKwJ.NPfIE = txtmax.Text
+            PlannerData.DelayMin = txtmin.Text
+            PlannerData.DelayMax = txtmax.Text
             Close()
         End If
     End Sub
@@ -432,7 +432,7 @@ Partial Public Class trfhO
     Private Sub filteredFSXATWAR(sender As Object, e As EventArgs)
         treeView1.Nodes.Clear()
         Dim GameVehicleNode = treeView1.Nodes.Add("GroundVehicles")
-        Dim di As New System.IO.DirectoryInfo(rxKwJ.XRHEc & "\Simobjects\GroundVehicles")
+        Dim di As New System.IO.DirectoryInfo(PlannerData.SimRoot & "\Simobjects\GroundVehicles")
         Dim dirs As System.IO.DirectoryInfo()
         Dim dir As System.IO.DirectoryInfo
         Dim tNL As System.Windows.Forms.TreeNode
@@ -451,7 +451,7 @@ Partial Public Class trfhO
     Private Sub allFSXObjects(sender As Object, e As EventArgs)
         treeView1.Nodes.Clear()
         Dim GameVehicleNode = treeView1.Nodes.Add("GroundVehicles")
-        Dim di As New System.IO.DirectoryInfo(rxKwJ.XRHEc & "\Simobjects\GroundVehicles")
+        Dim di As New System.IO.DirectoryInfo(PlannerData.SimRoot & "\Simobjects\GroundVehicles")
         Dim dirs As System.IO.DirectoryInfo()
         Dim dir As System.IO.DirectoryInfo
         Dim tNL As System.Windows.Forms.TreeNode

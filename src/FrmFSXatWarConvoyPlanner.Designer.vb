@@ -1,4 +1,4 @@
-Partial Class trfhO
+Partial Class FrmFSXatWarConvoyPlanner
     Inherits System.Windows.Forms.Form
 
     'Form overrides dispose to clean up the component list.
@@ -23,7 +23,7 @@ Partial Class trfhO
         Me.comboBox1 = New System.Windows.Forms.ComboBox()
         Me.treeView1 = New System.Windows.Forms.TreeView()
         Me.groupBox3 = New System.Windows.Forms.GroupBox()
-        Me.listViewEx1 = New JTCuG()
+        Me.listViewEx1 = New EditableListView()
         Me.btnImpCol = New System.Windows.Forms.Button()
         Me.btnSaveCol = New System.Windows.Forms.Button()
         Me.button2 = New System.Windows.Forms.Button()
@@ -339,7 +339,7 @@ Partial Class trfhO
     Private btnVehSelect As System.Windows.Forms.Button
     Private comboBox1 As System.Windows.Forms.ComboBox
     Private groupBox3 As System.Windows.Forms.GroupBox
-    Private listViewEx1 As JTCuG
+    Private listViewEx1 As EditableListView
     Private objectRenderer As ASToFra.ObjectRenderer.Renderer3DControl
     Private OpenFileDialog1 As System.Windows.Forms.OpenFileDialog
     Private Timer1 As System.Windows.Forms.Timer

@@ -1,0 +1,3 @@
+Public Class FrmNavalTask
+    Inherits System.Windows.Forms.Form
+End Class
