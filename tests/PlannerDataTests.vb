@@ -2,8 +2,6 @@ Imports System.Globalization
 Imports System.Threading
 Imports System.Xml
 
-<Assembly: CollectionBehavior(DisableTestParallelization:=True)>
-
 Public Class PlannerDataTests
 
     Public Sub New()

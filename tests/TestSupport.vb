@@ -1,0 +1,65 @@
+Imports System.Reflection
+
+<Assembly: CollectionBehavior(CollectionBehavior.CollectionPerAssembly)>
+
+''' <summary>
+''' What the tests share: the repository's folders, the stand-in simulator's registration, access
+''' to a form's private controls and handlers, and answers to the message boxes a job shows.
+''' </summary>
+Friend Module TestSupport
+
+    Friend Function RepoRoot() As String
+        Dim dir As New DirectoryInfo(AppDomain.CurrentDomain.BaseDirectory)
+        While Not Directory.Exists(Path.Combine(dir.FullName, "stubs", "sim"))
+            dir = dir.Parent
+        End While
+        Return dir.FullName
+    End Function
+
+    ''' <summary>
+    ''' Registers stubs/sim as the simulator's install, as the start script does.
+    ''' </summary>
+    Friend Sub UseStandInSimulator()
+        Microsoft.Win32.Registry.SetValue("HKEY_CURRENT_USER\SOFTWARE\Lockheed Martin\Prepar3D v2", "AppPath", Path.Combine(RepoRoot(), "stubs", "sim"))
+    End Sub
+
+    Friend Function GetField(ByVal target As Object, ByVal name As String) As Object
+        Return target.GetType().GetField(name, BindingFlags.Instance Or BindingFlags.NonPublic Or BindingFlags.Public Or BindingFlags.IgnoreCase).GetValue(target)
+    End Function
+
+    Friend Function CallPrivate(ByVal target As Object, ByVal name As String, ByVal ParamArray args As Object()) As Object
+        Return target.GetType().GetMethod(name, BindingFlags.Instance Or BindingFlags.NonPublic Or BindingFlags.Public Or BindingFlags.IgnoreCase).Invoke(target, args)
+    End Function
+
+    ''' <summary>
+    ''' Clicks the button with the given text on each message box that opens while the returned
+    ''' timer runs, and records the boxes' texts. Dispose the timer when the job is done.
+    ''' </summary>
+    Friend Function AnswerDialogs(ByVal buttonText As String, ByVal seen As List(Of String)) As Timer
+        Dim answerer As New Timer With {.Interval = 100}
+        AddHandler answerer.Tick,
+            Sub()
+                For Each frm As Form In Application.OpenForms.Cast(Of Form)().ToList()
+                    If frm.GetType().Name = "MessageBoxForm" Then
+                        Dim button As Button = FindButton(frm, buttonText)
+                        If button IsNot Nothing Then
+                            seen.Add(frm.Text & ": " & GetField(frm, "msgbox_text").ToString())
+                            button.PerformClick()
+                        End If
+                    End If
+                Next
+            End Sub
+        answerer.Start()
+        Return answerer
+    End Function
+
+    Private Function FindButton(ByVal parent As Control, ByVal text As String) As Button
+        For Each child As Control In parent.Controls
+            If TypeOf child Is Button AndAlso child.Text.Replace("&", "") = text Then Return CType(child, Button)
+            Dim inner As Button = FindButton(child, text)
+            If inner IsNot Nothing Then Return inner
+        Next
+        Return Nothing
+    End Function
+
+End Module
