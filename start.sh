@@ -4,7 +4,7 @@ set -euo pipefail
 cd "$(dirname "$0")"
 dotnet build src/App.vbproj -v q -nologo
 # The simulator's install: stubs/sim stands in for it, registered where the program looks for it.
-reg="$HOME/.mono/registry/CurrentUser/software/lockheed martin/prepar3d v2"
+reg="${MONO_REGISTRY_PATH:-$HOME/.mono/registry}/CurrentUser/software/lockheed martin/prepar3d v2"
 mkdir -p "$reg"
 printf '<values>\n<value name="AppPath" type="string">%s</value>\n</values>\n' "$PWD/stubs/sim" > "$reg/values.xml"
 cd src/bin/Debug/net48
