@@ -299,6 +299,10 @@ Public Class EditableListView
             ' Kept before editing so a convoy rename can locate the file under its previous name.
             Me.grOldValue = txtEditor.Text
             txtEditor.Show()
+            ' Under Mono a child window made after the list's own header and item windows lies
+            ' below them; adding it again stacks it on top.
+            Controls.Remove(txtEditor)
+            Controls.Add(txtEditor)
             txtEditor.Focus()
         Catch ex As ArgumentOutOfRangeException
         End Try
