@@ -31,7 +31,7 @@ Partial Public Class FrmFSXatWarConvoyPlanner
         InitializeComponent()
         Me.Text = "FSXWarConvoyPlanner " & Application.ProductVersion.ToString
         objectReader = New AllObjectReader
-        ' Registering routes OnSceneryChanged to this form; FormClosing removes it.
+        ' Registering routes OnSceneryChanged to this form; FormClosed removes it.
         EventDistributor.Instance.RegisterComponent(Me)
         Dim renderSettings As New Renderer3DSettings
         renderSettings.ShowGrid = False
@@ -344,13 +344,13 @@ Partial Public Class FrmFSXatWarConvoyPlanner
     End Sub
 
     Private Sub ToolsFrm_FormClosed(sender As Object, e As FormClosedEventArgs)
+        EventDistributor.Instance.UnRegisterComponent(Me)
         objectRenderer.Dispose()
         Dispose(True)
         MemoryHelper.FlushMemory()
     End Sub
 
     Private Sub ToolsFrm_FormClosing(sender As Object, e As FormClosingEventArgs)
-        EventDistributor.Instance.UnRegisterComponent(Me)
         ' The prompt appears only when rows exist and the column has not been saved since the last
         ' Select. Answering Yes lets the close go ahead.
         If listViewEx1.Items.Count > 0 And btnSaveCol.Enabled = True Then

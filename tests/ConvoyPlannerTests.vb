@@ -1,0 +1,67 @@
+Imports System.Xml
+
+Public Class ConvoyPlannerTests
+
+    Friend Shared Sub Pick(ByVal frm As Form, ByVal folder As String, ByVal index As Integer)
+        Dim tree As TreeView = CType(GetField(frm, "treeView1"), TreeView)
+        tree.SelectedNode = tree.Nodes(0).Nodes.Cast(Of TreeNode)().First(Function(n) n.Text = folder)
+        CType(GetField(frm, "comboBox1"), ComboBox).SelectedIndex = index
+    End Sub
+
+    <Fact>
+    Public Sub TwoRowColumnWithQuantityTwoSavesThreeUnits()
+        UseStandInSimulator()
+        Dim frm As New FrmFSXatWarConvoyPlanner()
+        frm.Show()
+        Pick(frm, "Supply_Truck", 1)
+        ' The stand-in renderer has read the .mdl and told the form, which ends the wait cursor.
+        Assert.False(frm.UseWaitCursor)
+        CType(GetField(frm, "txtDefVeh"), TextBox).Text = "2"
+        CallPrivate(frm, "btnSelect_Click", Nothing, EventArgs.Empty)
+        Pick(frm, "Light_Tank", 0)
+        CType(GetField(frm, "txtDefVeh"), TextBox).Text = "1"
+        CType(GetField(frm, "txtdefspeed"), TextBox).Text = "25"
+        CallPrivate(frm, "btnSelect_Click", Nothing, EventArgs.Empty)
+        CType(GetField(frm, "txtmin"), TextBox).Text = "3"
+        Dim col As String = Path.Combine(Path.GetTempPath(), Guid.NewGuid().ToString("N") & ".col")
+
+        CallPrivate(frm, "SavingColumn", col)
+
+        Dim doc As New XmlDocument()
+        doc.Load(col)
+        Dim units As XmlNodeList = doc.SelectNodes("/groundUnits/GroundUnitCool")
+        Assert.Equal({"Supply Truck Desert", "Supply Truck Desert", "Light Tank"}, units.Cast(Of XmlNode)().Select(Function(u) u("modelName").InnerText))
+        Assert.Equal({"35", "35", "25"}, units.Cast(Of XmlNode)().Select(Function(u) u("ktsSpeed").InnerText))
+        Assert.Equal("3", units(2)("delaymin").InnerText)
+        Assert.Equal("20", units(2)("delaymax").InnerText)
+        ' Add Convoy reads it back.
+        PlannerData.LoadFile(col)
+        Assert.Equal("GroundVehicle", PlannerData.VehicleType)
+        Assert.Equal(3, PlannerData.VehicleCount)
+        Dim seen As New List(Of String)
+        Using AnswerDialogs("Yes", seen)
+            frm.Close()
+        End Using
+        Assert.Equal({"Confirm Quit: You havn't save this Convoy. Do you really want to quit ?"}, seen)
+    End Sub
+
+    <Fact>
+    Public Sub RefusedQuitKeepsTheModelReadsComingBack()
+        UseStandInSimulator()
+        Dim frm As New FrmFSXatWarConvoyPlanner()
+        frm.Show()
+        Pick(frm, "Light_Tank", 0)
+        CallPrivate(frm, "btnSelect_Click", Nothing, EventArgs.Empty)
+        Using AnswerDialogs("No", New List(Of String))
+            frm.Close()
+        End Using
+
+        Pick(frm, "Supply_Truck", 0)
+
+        Assert.False(frm.UseWaitCursor)
+        Using AnswerDialogs("Yes", New List(Of String))
+            frm.Close()
+        End Using
+    End Sub
+
+End Class
