@@ -567,6 +567,8 @@ Friend Class PlannerData
             End If
 
             If VehicleType = "BoatVehicle" Then
+                AngleList.Clear()
+                DistanceList.Clear()
 
                 Dim nodes As XmlNodeList = xmlDoc.SelectNodes("/boatUnits/BoatUnitCool")
 
