@@ -287,6 +287,7 @@ Public Class EditableListView
             cboEditor.Text = Me.Items(rowIndex).SubItems(columnIndex).Text
             cboEditor.DropDownWidth = ComboWidth(sc)
             cboEditor.Show()
+            StackOnTop(cboEditor)
         Catch ex As ArgumentOutOfRangeException
         End Try
     End Sub
@@ -299,10 +300,7 @@ Public Class EditableListView
             ' Kept before editing so a convoy rename can locate the file under its previous name.
             Me.grOldValue = txtEditor.Text
             txtEditor.Show()
-            ' Under Mono a child window made after the list's own header and item windows lies
-            ' below them; adding it again stacks it on top.
-            Controls.Remove(txtEditor)
-            Controls.Add(txtEditor)
+            StackOnTop(txtEditor)
             txtEditor.Focus()
         Catch ex As ArgumentOutOfRangeException
         End Try
@@ -314,9 +312,19 @@ Public Class EditableListView
             mtbEditor.Location = p
             mtbEditor.Text = Me.Items(rowIndex).SubItems(columnIndex).Text
             mtbEditor.Show()
+            StackOnTop(mtbEditor)
             mtbEditor.Focus()
         Catch ex As ArgumentOutOfRangeException
         End Try
+    End Sub
+
+    ''' <summary>
+    ''' Under Mono a child window made after the list's own header and item windows lies below
+    ''' them; adding it again stacks it on top.
+    ''' </summary>
+    Private Sub StackOnTop(ByVal editor As Control)
+        Controls.Remove(editor)
+        Controls.Add(editor)
     End Sub
 
 #End Region
