@@ -320,7 +320,7 @@ Partial Class FrmFSXatWarConvoyPlanner
         Me.Controls.Add(Me.groupBox2)
         Me.FormBorderStyle = System.Windows.Forms.FormBorderStyle.None
         Me.Location = New System.Drawing.Point(155, 210)
-        Me.Name = "ToolsFrm"
+        Me.Name = "frmFSXatWarConvoyPlanner"
         Me.StartPosition = System.Windows.Forms.FormStartPosition.Manual
         Me.Text = "Create Vehicles Route"
         AddHandler Me.FormClosing, AddressOf Me.ToolsFrm_FormClosing
