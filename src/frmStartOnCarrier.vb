@@ -485,6 +485,7 @@ Partial Public Class frmStartOnCarrier
   Private Sub frmStartOnCarrier_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs)
     'disconnect from SimConnect server
     disconnect()
+    Main.RestoreMainForm()
 
   End Sub
 
