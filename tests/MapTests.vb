@@ -1,0 +1,122 @@
+Imports System.Globalization
+Imports System.Threading
+
+Public Class MapTests
+
+    Public Sub New()
+        Thread.CurrentThread.CurrentCulture = New CultureInfo("en-US")
+        UseStandInSimulator()
+        Directory.CreateDirectory(Path.Combine(Application.StartupPath, "tmp"))
+    End Sub
+
+    Private Shared Sub RightClick(ByVal map As Control, ByVal handler As String, ByVal dx As Integer, ByVal dy As Integer)
+        CallPrivate(map, handler, New MouseEventArgs(MouseButtons.Right, 1, map.Width \ 2 + dx, map.Height \ 2 + dy, 0))
+    End Sub
+
+    <Fact>
+    Public Sub NavalPathOfTwoClicks40KmApartGetsPointsEveryDefaultDistance()
+        Dim naval As New frmAddNavalRoute()
+        naval.Show()
+        Dim map As GMap.NET.WindowsForms.GMapControl = CType(GetField(naval, "_gMapControl1"), GMap.NET.WindowsForms.GMapControl)
+        ' At zoom 10 on the equator 262 pixels are 40 km.
+        map.Zoom = 10
+        RightClick(map, "OnMouseDown", -131, 0)
+        RightClick(map, "OnMouseDown", 131, 0)
+        Dim gpx As String = Path.Combine(Path.GetTempPath(), Guid.NewGuid().ToString("N") & ".gpx")
+        CallPrivate(naval, "SaveGpx", gpx)
+
+        PlannerData.ReadGpx(gpx)
+        ' The default distance is 9 km: points at 9, 18, 27 and 36 km after the first click.
+        Assert.Equal(5, PlannerData.Latitudes.Length)
+        For i As Integer = 1 To 4
+            Assert.Equal(9.0, PlannerData.DistanceKm(New OsmSharp.Math.Geo.GeoCoordinate(PlannerData.Latitudes(i - 1), PlannerData.Longitudes(i - 1)),
+                                                     New OsmSharp.Math.Geo.GeoCoordinate(PlannerData.Latitudes(i), PlannerData.Longitudes(i))), 3)
+        Next
+        Dim clicked As GMap.NET.PointLatLng = map.FromLocalToLatLng(map.Width \ 2 - 131, map.Height \ 2)
+        Assert.Equal(clicked.Lng, PlannerData.Longitudes(0), 9)
+        Dim ends = XDocument.Load(gpx).Root.Elements().Where(Function(el) el.Name.LocalName = "wpt").ToList()
+        Assert.Equal(map.FromLocalToLatLng(map.Width \ 2 + 131, map.Height \ 2).Lng, Double.Parse(ends(1).Attribute("lon").Value), 9)
+
+        Dim seen As New List(Of String)
+        Using AnswerDialogs("Yes", seen)
+            naval.Close()
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub ManualRouteClickedOnTheMapFillsTheRowAndReadsBack()
+        Dim dir As String = Directory.CreateDirectory(Path.Combine(Path.GetTempPath(), Guid.NewGuid().ToString("N"))).FullName
+        Dim map As String = Path.Combine(dir, "paris.pbf")
+        File.WriteAllText(map, "")
+        File.WriteAllText(Path.Combine(dir, "paris.ini"), "[General]" & vbLf & "Country=France" & vbLf & "MiddleMapLat=48.8566" & vbLf & "MiddleMapLon=2.3522" & vbLf)
+        ' The map chosen last, as "..." keeps it.
+        Dim config As New IniFile(Application.StartupPath & "\config.ini")
+        config.WriteValue("GroundMap", "LastMap", map)
+
+        Dim route As New frmAddRoute()
+        route.Show()
+        Assert.Equal("France", PlannerData.Region)
+        Dim rows As ListView = CType(GetField(route, "listViewItinerary"), ListView)
+        rows.Items.Clear()
+        rows.Items.Add(New ListViewItem({"48.8566", "2.3522"}))
+        CallPrivate(route, "btnItiCreate_Click", Nothing, EventArgs.Empty)
+
+        Dim road As FrmSelectRoad = Application.OpenForms.OfType(Of FrmSelectRoad)().Single()
+        CType(GetField(road, "_radioBtnManu"), RadioButton).Checked = True
+        CallPrivate(road, "radioBtnManu_Click", Nothing, EventArgs.Empty)
+        Dim mapControl As Control = CType(GetField(road, "_mapControl1"), Control)
+        RightClick(mapControl, "OnMouseClick", 0, 0)
+        RightClick(mapControl, "OnMouseClick", 100, -50)
+        RightClick(mapControl, "OnMouseClick", 200, 0)
+        CallPrivate(road, "btnValidate_Click", Nothing, EventArgs.Empty)
+        CallPrivate(route, "timer1_Tick", Nothing, EventArgs.Empty)
+
+        Assert.True(road.IsDisposed)
+        Assert.Equal(48.8566, Double.Parse(rows.Items(0).SubItems(0).Text), 6)
+        Assert.Equal(2.3522, Double.Parse(rows.Items(0).SubItems(1).Text), 6)
+        Dim endLon As Double = Double.Parse(rows.Items(0).SubItems(3).Text)
+        Assert.True(endLon > 2.3522)
+
+        PlannerData.ReadGpx(PlannerData.WaypointFile)
+        Assert.Equal(3, PlannerData.Latitudes.Length)
+        Assert.True(PlannerData.Latitudes(1) > 48.8566)
+        Assert.Equal(endLon, PlannerData.RouteEnd.Longitude, 9)
+
+        Dim seen As New List(Of String)
+        Using AnswerDialogs("Yes", seen)
+            route.Close()
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub CarrierOfAnAddedFormationIsTheValidatedStart()
+        ' Main's start reads the carriers' list.
+        PlannerData.Ini = New IniFile(Application.StartupPath & "\PA.cfg")
+        PlannerData.ReadIniSections()
+        ' Add Formation with bots and a naval path: the carrier sails 1 km east of the lead boat.
+        PlannerData.ReadGpx(PlannerDataTests.WriteGpx({36.5, -6.4}, {36.6, -6.4}))
+        PlannerData.VehicleType = "BoatVehicle"
+        PlannerData.VehicleCount = 2
+        PlannerData.ModelNames = New ArrayList({"Cargo Ship", "CVN68 Nimitz"})
+        PlannerData.BoatAngles = {0.0, 90.0}
+        PlannerData.BoatDistances = {0.0, 1000.0}
+        PlannerData.SpeedKts = "20"
+        PlannerData.WriteUnitsXml(Application.StartupPath & "\tmp\Fleet.oob.xml")
+        PlannerData.FormationNames = New ArrayList({"Fleet"})
+
+        Dim carrier As New frmStartOnCarrier()
+        carrier.Show()
+        CallPrivate(carrier, "btnValidChoice_Click", Nothing, EventArgs.Empty)
+
+        Assert.True(PlannerData.CarrierReady)
+        Dim items As ArrayList = PlannerData.CarrierStartItems
+        Assert.Equal("CVN68 Nimitz", items(0))
+        Assert.Equal("pos1", items(1))
+        Assert.Equal(36.5, CDbl(items(2)), 4)
+        Assert.Equal(-6.4 + 1.0 / (111.32 * Math.Cos(36.5 * Math.PI / 180)), CDbl(items(3)), 4)
+        Assert.Equal(20.1, CDbl(items(4)), 6)
+        Assert.Equal(90.0, CDbl(items(5)), 6)
+        Assert.False(carrier.Visible)
+    End Sub
+
+End Class
