@@ -7,7 +7,7 @@ dotnet build src/App.vbproj -v q -nologo
 # The stand-in cmd.exe (stubs/cmd) goes beside the program: Mono's Process.Start finds it in the current folder.
 dotnet build stubs/cmd/cmd.vbproj -v q -nologo -o src/bin/Debug/net48
 # The simulator's install: stubs/sim stands in for it, registered where the program looks for it.
-reg="${MONO_REGISTRY_PATH:-$HOME/.mono/registry}/CurrentUser/software/lockheed martin/prepar3d v2"
+reg="$HOME/.mono/registry/CurrentUser/software/lockheed martin/prepar3d v2"
 mkdir -p "$reg"
 printf '<values>\n<value name="AppPath" type="string">%s</value>\n</values>\n' "$PWD/stubs/sim" > "$reg/values.xml"
 cd src/bin/Debug/net48
