@@ -66,7 +66,7 @@ Partial Public Class frmMode
             config.WriteValue("CCPClient", "Active", "false")
         End If
 
-        Dim currentForm As Form = Form.ActiveForm
+        Dim currentForm As Form = Me
         Me.Hide()
         currentForm.Show()
         splash.Close()
