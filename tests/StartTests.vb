@@ -1,0 +1,83 @@
+''' <summary>
+''' The start path and the main window's own jobs: the list of the simulator's objects, the play
+''' mode dialog and quitting.
+''' </summary>
+Public Class StartTests
+
+    <Fact>
+    Public Sub MainStartListsSimObjectTitlesAndArchivesDownloads()
+        UseStandInSimulator()
+        Dim download As String = Path.Combine(Application.StartupPath, "Files", "Download")
+        Directory.CreateDirectory(download)
+        File.WriteAllText(Path.Combine(download, "Mission1.zip"), "zip")
+
+        Using New Main()
+        End Using
+
+        Dim titles As String() = File.ReadAllLines(Path.Combine(Application.StartupPath, "listobj.txt"))
+        Assert.Equal({"CVN68 Nimitz", "Cargo Ship", "Patrol Boat"}, titles.Take(3).OrderBy(Function(t) t, StringComparer.Ordinal))
+        Assert.Equal({"Light Tank", "Supply Truck", "Supply Truck Desert"}, titles.Skip(3).OrderBy(Function(t) t, StringComparer.Ordinal))
+        Assert.Equal(titles, PlannerData.ObjectList.Cast(Of String)())
+        Assert.False(File.Exists(Path.Combine(download, "Mission1.zip")))
+        Assert.True(File.Exists(Path.Combine(download, "Archive", "Mission1.zip")))
+    End Sub
+
+    <Fact>
+    Public Sub ModeValidateWritesServerThenSingleSettings()
+        Dim configPath As String = Path.Combine(Application.StartupPath, "config.ini")
+        File.Delete(configPath)
+        Dim config As New IniFile(configPath)
+        Dim value = Function(section As String, key As String) config.GetValue(section, key).ToString()
+
+        Dim server As New frmMode()
+        server.Show()
+        CallPrivate(server, "radioButton1_Click", server, EventArgs.Empty)
+        CType(GetField(server, "textBox4"), TextBox).Text = "10.0.0.5"
+        CType(GetField(server, "textBox2"), TextBox).Text = "8080"
+        CType(GetField(server, "textBox1"), TextBox).Text = "8090"
+        CType(GetField(server, "checkBox1"), CheckBox).Checked = True
+        CallPrivate(server, "btnValidate_Click", server, EventArgs.Empty)
+
+        Assert.Equal("Server", PlannerData.PlayMode)
+        Assert.Equal("Server", value("Mode", "Current"))
+        Assert.Equal("false", value("Mode", "AskAgain"))
+        Assert.Equal({"true", "10.0.0.5", "8080"}, {value("HTTPServer", "Active"), value("HTTPServer", "IP"), value("HTTPServer", "Port")})
+        Assert.Equal({"true", "10.0.0.5", "8090"}, {value("CCPServer", "Active"), value("CCPServer", "IP"), value("CCPServer", "Port")})
+        Assert.Equal({"false", "false"}, {value("HTTPClient", "Active"), value("CCPClient", "Active")})
+
+        Dim alone As New frmMode()
+        alone.Show()
+        CallPrivate(alone, "radioButton3_Click", alone, EventArgs.Empty)
+        CallPrivate(alone, "btnValidate_Click", alone, EventArgs.Empty)
+
+        Assert.Equal("Single", PlannerData.PlayMode)
+        Assert.Equal("Single", value("Mode", "Current"))
+        Assert.Equal({"false", "false", "false", "false"}, {value("HTTPServer", "Active"), value("CCPServer", "Active"), value("HTTPClient", "Active"), value("CCPClient", "Active")})
+    End Sub
+
+    <Fact>
+    Public Sub QuitAsksAndOnlyYesEmptiesTmp()
+        UseStandInSimulator()
+        Dim seen As New List(Of String)
+        Using main As New Main()
+            Dim convoy As String = Path.Combine(Application.StartupPath, "tmp", "Convoy1.oob.xml")
+            File.WriteAllText(convoy, "<groundUnits />")
+
+            Dim keep As New FormClosingEventArgs(CloseReason.UserClosing, False)
+            Using AnswerDialogs("No", seen)
+                CallPrivate(main, "Main_FormClosing", main, keep)
+            End Using
+            Assert.True(keep.Cancel)
+            Assert.True(File.Exists(convoy))
+
+            Dim quit As New FormClosingEventArgs(CloseReason.UserClosing, False)
+            Using AnswerDialogs("Yes", seen)
+                CallPrivate(main, "Main_FormClosing", main, quit)
+            End Using
+            Assert.False(quit.Cancel)
+            Assert.Empty(Directory.GetFiles(Path.Combine(Application.StartupPath, "tmp")))
+        End Using
+        Assert.Equal({"Confirm: Are you sure you want to quit ?", "Confirm: Are you sure you want to quit ?"}, seen)
+    End Sub
+
+End Class
