@@ -107,6 +107,8 @@ Public Class Main
             _Splash.ShowDialog()
             _Splash = Nothing
             Me.Show()
+        Else
+            PlannerData.PlayMode = ccpconfig.GetValue("Mode", "Current").ToString()
         End If
 
         If (PlannerData.PlayMode <> "Single" AndAlso TimeAdjuster.SyncWithNtpServer() = 1) Then

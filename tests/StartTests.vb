@@ -56,6 +56,22 @@ Public Class StartTests
     End Sub
 
     <Fact>
+    Public Sub StartWithoutTheModeDialogTakesTheSavedMode()
+        UseStandInSimulator()
+        File.WriteAllText(Path.Combine(Application.StartupPath, "config.ini"), "[Mode]" & vbCrLf & "Current=Single" & vbCrLf & "AskAgain=false" & vbCrLf)
+        PlannerData.PlayMode = ""
+        Dim seen As New List(Of String)
+        Using main As New Main()
+            Using no = AnswerDialogs("No", seen), ok = AnswerDialogs("OK", seen)
+                CallPrivate(main, "Main_Load", main, EventArgs.Empty)
+            End Using
+        End Using
+        Assert.Equal("Single", PlannerData.PlayMode)
+        ' In Single mode no clock synchronisation is tried, so the launch prompt is the only message.
+        Assert.Equal({"Launch Prepar3D: Prepar3D seems not running. Do you want to launch it ?"}, seen)
+    End Sub
+
+    <Fact>
     Public Sub QuitAsksAndOnlyYesEmptiesTmp()
         UseStandInSimulator()
         Dim seen As New List(Of String)
