@@ -197,14 +197,14 @@ Public Class FrmSelectRoad
                             ' add the route.
                             _layerRoute.AddRoute(route)
 
-                            Dim Num As String = PlannerData.CountFiles(System.Windows.Forms.Application.StartupPath & "\Tmp", "Column_route*.gpx", True)
+                            Dim Num As String = PlannerData.CountFiles(System.Windows.Forms.Application.StartupPath & "\tmp", "Column_route*.gpx", True)
 
-                            Dim routeFile As FileInfo = New FileInfo(System.Windows.Forms.Application.StartupPath & "\Tmp\Column_route" & Num & ".gpx")
+                            Dim routeFile As FileInfo = New FileInfo(System.Windows.Forms.Application.StartupPath & "\tmp\Column_route" & Num & ".gpx")
                             Dim writeStream As Stream = routeFile.OpenWrite()
                             route.SaveAsGpx(writeStream)
                             writeStream.Close()
 
-                            PlannerData.WaypointFile = System.Windows.Forms.Application.StartupPath & "\Tmp\Column_route" & Num & ".gpx"
+                            PlannerData.WaypointFile = System.Windows.Forms.Application.StartupPath & "\tmp\Column_route" & Num & ".gpx"
                         End If
                     End If
                 End If
@@ -285,13 +285,13 @@ Public Class FrmSelectRoad
 
             ' Auto mode reopens Column_route<Num>.gpx, so this number must name the file the last
             ' map click wrote.
-            Dim Num As String = PlannerData.CountFiles(System.Windows.Forms.Application.StartupPath & "\Tmp", "Column_route*.gpx", False)
+            Dim Num As String = PlannerData.CountFiles(System.Windows.Forms.Application.StartupPath & "\tmp", "Column_route*.gpx", False)
             PlannerData.Latitudes = Nothing
             PlannerData.RouteStart = Nothing
 
             If radioBtnAuto.Checked = True Then
                 'Open RoadFile
-                PlannerData.ReadGpx(System.Windows.Forms.Application.StartupPath & "\Tmp\Column_route" & Num & ".gpx", "")
+                PlannerData.ReadGpx(System.Windows.Forms.Application.StartupPath & "\tmp\Column_route" & Num & ".gpx", "")
             Else
 
                 '------------------------------------------------
@@ -306,7 +306,7 @@ Public Class FrmSelectRoad
                 ReDim PlannerData.Latitudes(0)
                 PlannerData.Latitudes(0) = Convert.ToDouble(_listLat.Item(0))
 
-                WriteGPX(System.Windows.Forms.Application.StartupPath & "\Tmp\Column_route" & Num & ".gpx")
+                WriteGPX(System.Windows.Forms.Application.StartupPath & "\tmp\Column_route" & Num & ".gpx")
 
             End If
 

@@ -45,8 +45,8 @@ Public Class Main
             System.IO.Directory.CreateDirectory(Application.StartupPath & "\Column_Route\Ground")
         End If
 
-        If (Not System.IO.Directory.Exists(Application.StartupPath & "\Tmp")) Then
-            System.IO.Directory.CreateDirectory(Application.StartupPath & "\Tmp")
+        If (Not System.IO.Directory.Exists(Application.StartupPath & "\tmp")) Then
+            System.IO.Directory.CreateDirectory(Application.StartupPath & "\tmp")
         End If
 
         If (Not System.IO.Directory.Exists(Application.StartupPath & "\Missions")) Then
