@@ -42,6 +42,7 @@ Public Class frmAddConvoy
 
         If PlannerData.PlayMode = "Client" Then
             tabPage2.Text = "Get Sever Files"
+            TabControl1.SelectedTab = tabPage2
             If TabPageExtensions.IsInTabControl(tabPage1) Then
                 TabPageExtensions.RemoveFromTabControl(tabPage1)
             End If
@@ -249,14 +250,12 @@ Public Class frmAddConvoy
                 PlannerData.SelectedFileName = txtConvoyName.Text
 
                 If PlannerData.VehicleType = "BoatVehicle" Then
-                    ' Without the overwrite flag, File.Copy throws IOException if this name
-                    ' already exists under Column_Route, even though no tmp file existed.
-                    File.Copy(f, Application.StartupPath & "\Column_Route\Boat\" & txtConvoyName.Text & ".oob.xml")
+                    File.Copy(f, Application.StartupPath & "\Column_Route\Boat\" & txtConvoyName.Text & ".oob.xml", True)
                     PlannerData.FormationNames.Add(txtConvoyName.Text)
                 End If
 
                 If PlannerData.VehicleType = "GroundVehicle" Then
-                    File.Copy(f, Application.StartupPath & "\Column_Route\Ground\" & txtConvoyName.Text & ".oob.xml")
+                    File.Copy(f, Application.StartupPath & "\Column_Route\Ground\" & txtConvoyName.Text & ".oob.xml", True)
                 End If
 
                 PlannerData.RouteSaved = True
