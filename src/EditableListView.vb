@@ -489,7 +489,7 @@ Public Class EditableListView
                                 ' Declining restores the previous name in the cell and leaves both
                                 ' files in place.
                                 Me.Items(rowIndex).SubItems(columnIndex).Text = Me.grOldValue
-                                Me.grOldValue = ""
+                                txtEditor.Text = Me.grOldValue
                                 Exit Sub
                             End If
                         Else
@@ -497,7 +497,7 @@ Public Class EditableListView
                             ' the cell keeps the new name.
                             IO.File.Move(System.Windows.Forms.Application.StartupPath & "\tmp\" & Me.grOldValue & ".oob.xml", strOOBFile)
                         End If
-
+                        Me.grOldValue = txtEditor.Text
                     End If
                 End If
             End If

@@ -56,8 +56,11 @@ Partial Public Class FrmFSXatWarMonitoring
         Me.ControlBox = False
         Me.Controls.Add(Me.listViewConvoys)
         Me.FormBorderStyle = System.Windows.Forms.FormBorderStyle.None
+        Me.Location = New System.Drawing.Point(160, 215)
         Me.Name = "FrmFSXatWarMonitoring"
+        Me.StartPosition = System.Windows.Forms.FormStartPosition.Manual
         Me.Text = "Monitoring"
+        AddHandler Me.FormClosing, AddressOf Me.FrmFSXatWarMonitoring_FormClosing
         Me.ResumeLayout(False)
 
     End Sub

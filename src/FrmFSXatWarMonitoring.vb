@@ -42,6 +42,17 @@ Public Class FrmFSXatWarMonitoring
         End If
     End Sub
 
+    ''' <summary>
+    ''' Main closes the active screen when it opens another; the monitor then only hides and keeps
+    ''' its rows, until CloseMonitoring.
+    ''' </summary>
+    Private Sub FrmFSXatWarMonitoring_FormClosing(ByVal sender As Object, ByVal e As FormClosingEventArgs)
+        If Timer1.Enabled AndAlso e.CloseReason = CloseReason.UserClosing Then
+            e.Cancel = True
+            Me.Hide()
+        End If
+    End Sub
+
     Public Sub CloseMonitoring()
         Timer1.Enabled = False
     End Sub
