@@ -1,0 +1,71 @@
+Imports System.Reflection
+
+Public Class MonitoringTests
+
+    Private Shared ReadOnly Folder As String = Application.StartupPath
+
+    Private Shared Function Rows(ByVal list As ListView) As String()
+        Return list.Items.Cast(Of ListViewItem).Select(Function(i) i.SubItems(0).Text & " " & i.SubItems(1).Text).ToArray()
+    End Function
+
+    <Fact>
+    Public Sub HandedOverConvoyGetsARowAndRenamingItRenamesItsTmpFile()
+        Directory.CreateDirectory(Folder & "\tmp")
+        File.WriteAllText(Folder & "\tmp\Tanks.oob.xml", "<groundUnits />")
+        File.Delete(Folder & "\tmp\Panzers.oob.xml")
+        Dim frm As New FrmFSXatWarMonitoring()
+        frm.Show()
+        Dim list As EditableListView = CType(GetField(frm, "listViewConvoys"), EditableListView)
+        PlannerData.SelectedFileName = "Tanks"
+        PlannerData.StartTime = "06:30:00"
+        PlannerData.RouteChanged = True
+
+        CallPrivate(frm, "Timer1_Tick", frm, EventArgs.Empty)
+
+        Assert.Equal({"Tanks 06:30:00"}, Rows(list))
+        Assert.False(PlannerData.RouteChanged)
+
+        ' A click on the name cell opens its text box; leaving the box renames the file.
+        Dim click As New MouseEventArgs(MouseButtons.Left, 1, 5, list.Items(0).Bounds.Top + 2, 0)
+        GetType(ListView).GetMethod("OnMouseDown", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(list, {click})
+        GetType(ListView).GetMethod("OnMouseUp", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(list, {click})
+        Dim editor As TextBox = CType(GetField(list, "txtEditor"), TextBox)
+        Assert.True(editor.Visible)
+        editor.Text = "Panzers"
+        Dim seen As New List(Of String)
+        Using AnswerDialogs("Yes", seen)
+            ' The box may be left more than once (hiding it leaves it too): the rename happens once.
+            CallPrivate(list, "TextBoxChangeTextHandler", editor, EventArgs.Empty)
+            CallPrivate(list, "TextBoxChangeTextHandler", editor, EventArgs.Empty)
+        End Using
+
+        Assert.Empty(seen)
+        Assert.Equal({"Panzers 06:30:00"}, Rows(list))
+        Assert.True(File.Exists(Folder & "\tmp\Panzers.oob.xml"))
+        Assert.False(File.Exists(Folder & "\tmp\Tanks.oob.xml"))
+
+        ' Main closes the active screen when it opens another: the monitor hides until the quit.
+        frm.Close()
+        Assert.False(frm.IsDisposed)
+        frm.CloseMonitoring()
+        frm.Close()
+        Assert.True(frm.IsDisposed)
+    End Sub
+
+    <Fact>
+    Public Sub MissionConvoysGetRowsWithTheirStartHours()
+        Directory.CreateDirectory(Folder & "\Missions")
+        File.WriteAllLines(Folder & "\Missions\Start_Hours.txt", {"Alpha;08:15:00", "Bravo;09:30:00"})
+        Dim frm As New FrmFSXatWarMonitoring()
+        PlannerData.RouteChanged = False
+
+        PlannerData.MissionConvoys = New ArrayList({Folder & "\Missions\Alpha.oob.xml", Folder & "\Missions\Bravo.oob.xml"})
+        CallPrivate(frm, "Timer1_Tick", frm, EventArgs.Empty)
+        CallPrivate(frm, "Timer1_Tick", frm, EventArgs.Empty)
+
+        Assert.Equal({"Alpha 08:15:00", "Bravo 09:30:00"}, Rows(CType(GetField(frm, "listViewConvoys"), ListView)))
+        frm.CloseMonitoring()
+        frm.Dispose()
+    End Sub
+
+End Class
