@@ -68,7 +68,7 @@ Partial Public Class frmMode
 
         Dim currentForm As Form = Me
         Me.Hide()
-        currentForm?.Show()
+        currentForm.Show()
         splash.Close()
         Close()
     End Sub
