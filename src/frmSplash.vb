@@ -17,10 +17,6 @@ Partial Public Class frmSplash
 
     Private Sub Timer1_Tick(ByVal sender As Object, ByVal e As EventArgs)
         Timer1.Stop()
-        Dim splash As New frmSplash()
-        splash.Show()
-        splash.Hide()
-        splash.Close()
         Close()
     End Sub
 End Class
