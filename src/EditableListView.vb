@@ -475,15 +475,14 @@ Public Class EditableListView
 
     Private Sub TextBoxChangeText(ByVal sender As Object, ByVal e As KeyPressEventArgs)
         If e.KeyChar = ControlChars.Cr Then
-            Me.Items(rowIndex).SubItems(columnIndex).Text = txtEditor.Text
-            txtEditor.Hide()
+            TextBoxChangeTextHandler(sender, e)
         End If
     End Sub
 
     Private Sub TextBoxChangeTextHandler(ByVal sender As Object, ByVal e As EventArgs)
-        ' Handles the Leave event of the Text Box
+        ' Handles the Leave event of the Text Box, and Enter. A box already hidden was committed.
         Try
-            If rowIndex <> -1 AndAlso columnIndex <> -1 Then
+            If rowIndex <> -1 AndAlso columnIndex <> -1 AndAlso txtEditor.Visible Then
                 Me.Items(rowIndex).SubItems(columnIndex).Text = txtEditor.Text
                 txtEditor.Hide()
                 If Items.Count > 0 And Columns(0).Text = "Convoy" And columnIndex = 0 Then
