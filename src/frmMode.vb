@@ -95,12 +95,14 @@ Partial Public Class frmMode
     End Sub
 
     ''' <summary>
-    ''' Only the other two buttons are cleared. The matching button's Checked state is left as is.
+    ''' Ticks the matching button and clears the other two, so that the button shown ticked is the
+    ''' mode saved.
     ''' </summary>
     Private Sub SetServerMode()
         textBox4.Text = config.GetValue("HTTPServer", "IP").ToString()
         textBox2.Text = config.GetValue("HTTPServer", "Port").ToString()
         textBox1.Text = config.GetValue("CCPServer", "Port").ToString()
+        radioButton1.Checked = True
         radioButton2.Checked = False
         radioButton3.Checked = False
         mode = "Server"
@@ -111,6 +113,7 @@ Partial Public Class frmMode
         textBox4.Text = config.GetValue("HTTPClient", "IP").ToString()
         textBox2.Text = config.GetValue("HTTPClient", "Port").ToString()
         textBox1.Text = config.GetValue("CCPClient", "Port").ToString()
+        radioButton2.Checked = True
         radioButton1.Checked = False
         radioButton3.Checked = False
         mode = "Client"
@@ -118,6 +121,7 @@ Partial Public Class frmMode
     End Sub
 
     Private Sub SetSingleMode()
+        radioButton3.Checked = True
         radioButton1.Checked = False
         radioButton2.Checked = False
         mode = "Single"
