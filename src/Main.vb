@@ -147,7 +147,8 @@ Public Class Main
         If PlannerData.Opened Then
         Else
             txtnotimplemented.Visible = False
-            Me.Height = 643
+            ' Heights are at the designer's font height (13); they grow with the font, as the screens do.
+            Me.Height = CInt(643 * CurrentAutoScaleDimensions.Height / 13)
             HideChilds()
             richTextBox1.Visible = False
             EnableBtnDlyConvoy(True)
@@ -161,7 +162,7 @@ Public Class Main
         txtnotimplemented.Visible = False
         If PlannerData.Opened Then
         Else
-            Me.Height = 643
+            Me.Height = CInt(643 * CurrentAutoScaleDimensions.Height / 13)
             HideChilds()
             richTextBox1.Visible = False
             EnableNowFright(True)
@@ -177,7 +178,7 @@ Public Class Main
         End If
         HideChilds()
         txtnotimplemented.Visible = False
-        Me.Height = 716
+        Me.Height = CInt(716 * CurrentAutoScaleDimensions.Height / 13)
         richTextBox1.Visible = False
         EnableBtnDlyConvoy(False)
         EnableNowFright(False)
@@ -196,7 +197,7 @@ Public Class Main
         If (Not PlannerData.Opened) Then
             Me.BackgroundImage = pbx_bg
             txtnotimplemented.Visible = False
-            Me.Height = 642
+            Me.Height = CInt(642 * CurrentAutoScaleDimensions.Height / 13)
             HideChilds()
             Dim pinvoke As Integer = CInt(richTextBox1.Handle)
             WindowApi.GetWindowLong(pinvoke, -20)
