@@ -61,6 +61,7 @@ Partial Public Class FrmFSXatWarMonitoring
         Me.StartPosition = System.Windows.Forms.FormStartPosition.Manual
         Me.Text = "Monitoring"
         AddHandler Me.FormClosing, AddressOf Me.FrmFSXatWarMonitoring_FormClosing
+        AddHandler Me.VisibleChanged, AddressOf Me.FrmFSXatWarMonitoring_VisibleChanged
         Me.ResumeLayout(False)
 
     End Sub

@@ -53,6 +53,17 @@ Public Class FrmFSXatWarMonitoring
         End If
     End Sub
 
+    ''' <summary>
+    ''' Under Mono, rows added while the monitor is hidden leave the rows' window over the column
+    ''' headers; laying the list out again once it is shown puts the headers back on top.
+    ''' </summary>
+    Private Sub FrmFSXatWarMonitoring_VisibleChanged(ByVal sender As Object, ByVal e As EventArgs)
+        If Visible Then
+            listViewConvoys.View = View.List
+            listViewConvoys.View = View.Details
+        End If
+    End Sub
+
     Public Sub CloseMonitoring()
         Timer1.Enabled = False
     End Sub
