@@ -438,9 +438,6 @@ Public Class frmAddConvoy
     Private Sub Button2_Click_1(sender As Object, e As EventArgs)
         Dim zipName As String
         btnGetConvoys.Enabled = False
-        ' This deletes every file directly in the Missions folder, but not its subfolders, and it
-        ' runs before the selection is checked.
-        System.IO.Directory.GetFiles(extractPath).ToList().ForEach(AddressOf File.Delete)
 
         If listBox1.SelectedItem IsNot Nothing Then
             ' The list line plus ".zip" names both the URL and the local file, e.g. "Mission1"
@@ -450,6 +447,9 @@ Public Class frmAddConvoy
                 MessageBox.Show("The selected file name is not valid.")
                 Exit Sub
             End If
+            ' The download replaces every file directly in the Missions folder, but not its
+            ' subfolders.
+            System.IO.Directory.GetFiles(extractPath).ToList().ForEach(AddressOf File.Delete)
             Dim myWebClient As New WebClient
             Dim FilePath As String = Nothing
             FilePath = downloadUrl + zipName
