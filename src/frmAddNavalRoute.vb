@@ -105,10 +105,19 @@ Partial Public Class frmAddNavalRoute
       lvi.SubItems.Add(waypointCount.ToString())
 
       listViewEx2.Items.Add(lvi)
+      ' Save writes the imported path from these, as it does a clicked one.
+      startLat = lvi.SubItems(0).Text
+      startLon = lvi.SubItems(1).Text
+      endLat = lvi.SubItems(2).Text
+      endLon = lvi.SubItems(3).Text
+      latitudes.Clear()
+      longitudes.Clear()
 
       Dim B As PointLatLng
       For pointIndex As Integer = 0 To waypointCount Step 1
         B = New PointLatLng(PlannerData.Latitudes(pointIndex), PlannerData.Longitudes(pointIndex))
+        latitudes.Append(PlannerData.Latitudes(pointIndex).ToString() & ";")
+        longitudes.Append(PlannerData.Longitudes(pointIndex).ToString() & ";")
         ' First point green, last red, others blue. A one-point route (waypointCount 0) takes the
         ' first branch and shows green.
         If pointIndex = 0 Then
