@@ -97,6 +97,8 @@ Partial Public Class frmStartOnCarrier
     cmbPosition.Items.Clear()
     txtlat.Text = ""
     txtlon.Text = ""
+    lstlatsUFOCarriers.Clear()
+    lstlongsUFOCarriers.Clear()
 
     lstModeltitles = New ArrayList
     Dim lstmodelName As New ArrayList
