@@ -112,4 +112,19 @@ Public Class AddConvoyTests
         Assert.False(File.Exists(zip))
     End Sub
 
+    <Fact>
+    Public Sub GetWithNoMissionSelectedKeepsTheMissionFetchedBefore()
+        Dim kept As String = Path.Combine(Folder, "Missions\Start_Hours.txt")
+        File.WriteAllText(kept, "Alpha;08:15:00")
+        Dim frm As New frmAddConvoy()
+        Dim seen As New List(Of String)
+
+        Using AnswerDialogs("OK", seen)
+            CallPrivate(frm, "Button2_Click_1", frm, EventArgs.Empty)
+        End Using
+
+        Assert.Equal({": You must select one file in the list before to get it."}, seen)
+        Assert.True(File.Exists(kept))
+    End Sub
+
 End Class

@@ -46,6 +46,33 @@ Public Class ConvoyPlannerTests
     End Sub
 
     <Fact>
+    Public Sub SpeedCommittedWithEnterStaysInItsRowWhenTheRowIsMovedUp()
+        UseStandInSimulator()
+        Dim frm As New FrmFSXatWarConvoyPlanner()
+        frm.Show()
+        Pick(frm, "Supply_Truck", 0)
+        CallPrivate(frm, "btnSelect_Click", Nothing, EventArgs.Empty)
+        Pick(frm, "Light_Tank", 0)
+        CallPrivate(frm, "btnSelect_Click", Nothing, EventArgs.Empty)
+        Dim list As EditableListView = CType(GetField(frm, "listViewEx1"), EditableListView)
+        ' A click on the second row's speed opens its text box; Enter writes 50 there.
+        ClickList(list, list.Columns(0).Width + list.Columns(1).Width + 5, list.Items(1).Bounds.Top + 2)
+        Dim editor As TextBox = CType(GetField(list, "txtEditor"), TextBox)
+        editor.Text = "50"
+        CallPrivate(list, "TextBoxChangeText", editor, New KeyPressEventArgs(ControlChars.Cr))
+
+        ' Move Up, and only then the box is left (Mono leaves it at the next focus change).
+        list.Items(1).Selected = True
+        CallPrivate(list, "UpWayPoint", Nothing, EventArgs.Empty)
+        CallPrivate(list, "TextBoxChangeTextHandler", editor, EventArgs.Empty)
+
+        Assert.Equal({"Light Tank 50", "Supply Truck 35"}, list.Items.Cast(Of ListViewItem)().Select(Function(i) i.SubItems(1).Text & " " & i.SubItems(2).Text))
+        Using AnswerDialogs("Yes", New List(Of String))
+            frm.Close()
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub RefusedQuitKeepsTheModelReadsComingBack()
         UseStandInSimulator()
         Dim frm As New FrmFSXatWarConvoyPlanner()

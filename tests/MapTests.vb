@@ -44,6 +44,28 @@ Public Class MapTests
     End Sub
 
     <Fact>
+    Public Sub ImportedNavalPathSavesItsPointsStartAndEnd()
+        Dim saved As String = PlannerDataTests.WriteGpx({43.0, 6.0}, {43.05, 6.1}, {43.1, 6.2})
+        Dim naval As New frmAddNavalRoute()
+        naval.Show()
+        Using AnswerFileDialog(CType(GetField(naval, "_openFileDialog1"), FileDialog), saved)
+            CallPrivate(naval, "btnImpRoute_Click", Nothing, EventArgs.Empty)
+        End Using
+        Dim gpx As String = Path.Combine(Path.GetTempPath(), Guid.NewGuid().ToString("N") & ".gpx")
+
+        CallPrivate(naval, "SaveGpx", gpx)
+
+        PlannerData.ReadGpx(gpx)
+        Assert.Equal({43.0, 43.05, 43.1}, PlannerData.Latitudes)
+        Assert.Equal({6.0, 6.1, 6.2}, PlannerData.Longitudes)
+        Dim ends = XDocument.Load(gpx).Root.Elements().Where(Function(el) el.Name.LocalName = "wpt").Select(Function(el) el.Attribute("lat").Value & " " & el.Attribute("lon").Value)
+        Assert.Equal({"43 6", "43.1 6.2"}, ends)
+        Using AnswerDialogs("Yes", New List(Of String))
+            naval.Close()
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub ManualRouteClickedOnTheMapFillsTheRowAndReadsBack()
         Dim dir As String = Directory.CreateDirectory(Path.Combine(Path.GetTempPath(), Guid.NewGuid().ToString("N"))).FullName
         Dim map As String = Path.Combine(dir, "paris.pbf")
@@ -88,20 +110,27 @@ Public Class MapTests
         End Using
     End Sub
 
-    <Fact>
-    Public Sub CarrierOfAnAddedFormationIsTheValidatedStart()
-        ' Main's start reads the carriers' list.
-        PlannerData.Ini = New IniFile(Application.StartupPath & "\PA.cfg")
-        PlannerData.ReadIniSections()
-        ' Add Formation with bots and a naval path: the carrier sails 1 km east of the lead boat.
-        PlannerData.ReadGpx(PlannerDataTests.WriteGpx({36.5, -6.4}, {36.6, -6.4}))
+    ''' <summary>
+    ''' Add Formation with boats and a naval path that starts at lat, lon: the carrier sails 1 km
+    ''' east of the lead boat.
+    ''' </summary>
+    Private Shared Sub AddFormation(ByVal name As String, ByVal lat As Double, ByVal lon As Double)
+        PlannerData.ReadGpx(PlannerDataTests.WriteGpx({lat, lon}, {lat + 0.1, lon}))
         PlannerData.VehicleType = "BoatVehicle"
         PlannerData.VehicleCount = 2
         PlannerData.ModelNames = New ArrayList({"Cargo Ship", "CVN68 Nimitz"})
         PlannerData.BoatAngles = {0.0, 90.0}
         PlannerData.BoatDistances = {0.0, 1000.0}
         PlannerData.SpeedKts = "20"
-        PlannerData.WriteUnitsXml(Application.StartupPath & "\tmp\Fleet.oob.xml")
+        PlannerData.WriteUnitsXml(Application.StartupPath & "\tmp\" & name & ".oob.xml")
+    End Sub
+
+    <Fact>
+    Public Sub CarrierOfAnAddedFormationIsTheValidatedStart()
+        ' Main's start reads the carriers' list.
+        PlannerData.Ini = New IniFile(Application.StartupPath & "\PA.cfg")
+        PlannerData.ReadIniSections()
+        AddFormation("Fleet", 36.5, -6.4)
         PlannerData.FormationNames = New ArrayList({"Fleet"})
 
         Dim carrier As New frmStartOnCarrier()
@@ -117,6 +146,24 @@ Public Class MapTests
         Assert.Equal(20.1, CDbl(items(4)), 6)
         Assert.Equal(90.0, CDbl(items(5)), 6)
         Assert.False(carrier.Visible)
+    End Sub
+
+    <Fact>
+    Public Sub EachFormationShowsAndValidatesItsOwnCarrierPosition()
+        PlannerData.Ini = New IniFile(Application.StartupPath & "\PA.cfg")
+        PlannerData.ReadIniSections()
+        AddFormation("Fleet1", 36.03, -4.04)
+        AddFormation("Fleet2", 37.44, 15.29)
+        PlannerData.FormationNames = New ArrayList({"Fleet1", "Fleet2"})
+        Dim carrier As New frmStartOnCarrier()
+        carrier.Show()
+
+        CType(GetField(carrier, "cmbformation"), ComboBox).SelectedIndex = 1
+
+        Assert.Equal(37.44, Double.Parse(CType(GetField(carrier, "txtlat"), TextBox).Text), 4)
+        CallPrivate(carrier, "btnValidChoice_Click", Nothing, EventArgs.Empty)
+        Assert.Equal(37.44, CDbl(PlannerData.CarrierStartItems(2)), 4)
+        Assert.Equal(15.29, CDbl(PlannerData.CarrierStartItems(3)), 1)
     End Sub
 
 End Class

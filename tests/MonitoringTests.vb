@@ -1,5 +1,3 @@
-Imports System.Reflection
-
 Public Class MonitoringTests
 
     Private Shared ReadOnly Folder As String = Application.StartupPath
@@ -26,9 +24,7 @@ Public Class MonitoringTests
         Assert.False(PlannerData.RouteChanged)
 
         ' A click on the name cell opens its text box; leaving the box renames the file.
-        Dim click As New MouseEventArgs(MouseButtons.Left, 1, 5, list.Items(0).Bounds.Top + 2, 0)
-        GetType(ListView).GetMethod("OnMouseDown", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(list, {click})
-        GetType(ListView).GetMethod("OnMouseUp", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(list, {click})
+        ClickList(list, 5, list.Items(0).Bounds.Top + 2)
         Dim editor As TextBox = CType(GetField(list, "txtEditor"), TextBox)
         Assert.True(editor.Visible)
         editor.Text = "Panzers"

@@ -23,7 +23,7 @@ Public Class StartTests
     End Sub
 
     <Fact>
-    Public Sub ModeValidateWritesServerThenSingleSettings()
+    Public Sub ModeDialogFirstShowsSingleThenValidateWritesServerAndSingleSettings()
         Dim configPath As String = Path.Combine(Application.StartupPath, "config.ini")
         File.Delete(configPath)
         Dim config As New IniFile(configPath)
@@ -31,6 +31,9 @@ Public Class StartTests
 
         Dim server As New frmMode()
         server.Show()
+        ' A first start: Single, the mode Validate would save, is ticked and its settings hidden.
+        Assert.Equal({False, False, True}, {"radioButton1", "radioButton2", "radioButton3"}.Select(Function(b) CType(GetField(server, b), RadioButton).Checked))
+        Assert.False(CType(GetField(server, "groupBox1"), GroupBox).Visible)
         CallPrivate(server, "radioButton1_Click", server, EventArgs.Empty)
         CType(GetField(server, "textBox4"), TextBox).Text = "10.0.0.5"
         CType(GetField(server, "textBox2"), TextBox).Text = "8080"

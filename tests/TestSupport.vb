@@ -32,6 +32,15 @@ Friend Module TestSupport
     End Function
 
     ''' <summary>
+    ''' Clicks a list at x, y as the mouse does (down, then up), which opens a cell's editor.
+    ''' </summary>
+    Friend Sub ClickList(ByVal list As ListView, ByVal x As Integer, ByVal y As Integer)
+        Dim click As New MouseEventArgs(MouseButtons.Left, 1, x, y, 0)
+        GetType(ListView).GetMethod("OnMouseDown", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(list, {click})
+        GetType(ListView).GetMethod("OnMouseUp", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(list, {click})
+    End Sub
+
+    ''' <summary>
     ''' Clicks the button with the given text on each message box that opens while the returned
     ''' timer runs, and records the boxes' texts. Dispose the timer when the job is done.
     ''' </summary>
@@ -48,6 +57,25 @@ Friend Module TestSupport
                         End If
                     End If
                 Next
+            End Sub
+        answerer.Start()
+        Return answerer
+    End Function
+
+    ''' <summary>
+    ''' Picks the given file in the dialog when it opens while the returned timer runs (Mono's
+    ''' dialog: its file name box and its Open or Save button).
+    ''' </summary>
+    Friend Function AnswerFileDialog(ByVal dialog As FileDialog, ByVal fileName As String) As Timer
+        Dim answerer As New Timer With {.Interval = 100}
+        AddHandler answerer.Tick,
+            Sub()
+                Dim box As ComboBox = CType(GetType(FileDialog).GetField("fileNameComboBox", BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(dialog), ComboBox)
+                If box.Visible Then
+                    answerer.Stop()
+                    box.Text = fileName
+                    CType(GetType(FileDialog).GetField("openSaveButton", BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(dialog), Button).PerformClick()
+                End If
             End Sub
         answerer.Start()
         Return answerer
