@@ -444,6 +444,11 @@ Public Class EditableListView
     Protected Overrides Sub OnMouseDown(ByVal e As MouseEventArgs)
         Try
             If e.Button = MouseButtons.Right Then
+                ' A right click writes a typed value into its own row before any menu acts, and
+                ' opens no editor on its release, also when a message box took the last mouse up.
+                IsMouseDown = False
+                TextBoxChangeTextHandler(txtEditor, e)
+                If mtbEditor.Visible Then MaskedChangeTextHandler(mtbEditor, e)
                 ' And evaluates both sides, so Columns(0) is read even when the list is empty.
                 ' With no columns the catch handles it.
                 If Items.Count > 0 And Columns(0).Text = "ID" Then
