@@ -21,7 +21,13 @@ Public Class FrmFSXatWarMonitoring
     Private Sub Timer1_Tick(ByVal sender As Object, ByVal e As EventArgs)
         If PlannerData.RouteChanged Then
             PlannerData.RouteChanged = False
-            listViewConvoys.Items.Add(New ListViewItem(New String() {PlannerData.SelectedFileName, PlannerData.StartTime}))
+            ' A replaced convoy or formation keeps its one row and shows its new start time.
+            Dim row As ListViewItem = listViewConvoys.Items.Cast(Of ListViewItem)().FirstOrDefault(Function(i) String.Equals(i.Text, PlannerData.SelectedFileName, StringComparison.OrdinalIgnoreCase))
+            If row Is Nothing Then
+                listViewConvoys.Items.Add(New ListViewItem(New String() {PlannerData.SelectedFileName, PlannerData.StartTime}))
+            Else
+                row.SubItems(1).Text = PlannerData.StartTime
+            End If
         End If
 
         If PlannerData.MissionConvoys IsNot shownMissions Then
