@@ -375,7 +375,6 @@ Partial Public Class FrmFSXatWarConvoyPlanner
                 .Filter = "Col files (*.col)|*.col"
             }
         If sfd.ShowDialog() = DialogResult.OK Then
-            SavingColumn(sfd.FileName)
             ' Disabling the button marks the column as saved, so the Close below passes
             ' FormClosing without the unsaved prompt.
             btnSaveCol.Enabled = False
@@ -385,6 +384,7 @@ Partial Public Class FrmFSXatWarConvoyPlanner
             If txtmax.Text = "" Then
                 txtmax.Text = "30"
             End If
+            SavingColumn(sfd.FileName)
             PlannerData.DelayMin = txtmin.Text
             PlannerData.DelayMax = txtmax.Text
             Close()
