@@ -130,6 +130,8 @@ Partial Public Class frmAddNavalRoute
         Dim B1 As GMarkerGoogle = New GMarkerGoogle(B, markerType)
         overlay.Markers.Add(B1)
       Next
+      ' A click after the import continues from the path's last point.
+      lastPoint = New GeoCoordinate(PlannerData.Latitudes(waypointCount), PlannerData.Longitudes(waypointCount))
     End If
   End Sub
 
