@@ -67,9 +67,42 @@ Public Class ConvoyPlannerTests
         CallPrivate(list, "TextBoxChangeTextHandler", editor, EventArgs.Empty)
 
         Assert.Equal({"Light Tank 50", "Supply Truck 35"}, list.Items.Cast(Of ListViewItem)().Select(Function(i) i.SubItems(1).Text & " " & i.SubItems(2).Text))
+
+        ' A click takes the focus to the list; 44 typed into the second row is then right-clicked
+        ' away, which under Mono leaves the focus in the box.
+        list.Focus()
+        ClickList(list, list.Columns(0).Width + list.Columns(1).Width + 5, list.Items(1).Bounds.Top + 2)
+        editor.Text = "44"
+        list.Items(0).Selected = False
+        list.Items(1).Selected = True
+        ClickList(list, 5, list.Items(1).Bounds.Top + 2, MouseButtons.Right)
+        CallPrivate(list, "UpWayPoint", Nothing, EventArgs.Empty)
+        CallPrivate(list, "TextBoxChangeTextHandler", editor, EventArgs.Empty)
+
+        Assert.Equal({"Supply Truck 44", "Light Tank 50"}, list.Items.Cast(Of ListViewItem)().Select(Function(i) i.SubItems(1).Text & " " & i.SubItems(2).Text))
         Using AnswerDialogs("Yes", New List(Of String))
             frm.Close()
         End Using
+    End Sub
+
+    <Fact>
+    Public Sub SavedColumnWithEmptyDelaysHoldsTheDefaultsTheScreenFillsIn()
+        UseStandInSimulator()
+        Dim frm As New FrmFSXatWarConvoyPlanner()
+        frm.Show()
+        Pick(frm, "Light_Tank", 0)
+        CallPrivate(frm, "btnSelect_Click", Nothing, EventArgs.Empty)
+        CType(GetField(frm, "txtmin"), TextBox).Text = ""
+        CType(GetField(frm, "txtmax"), TextBox).Text = ""
+        Dim col As String = Path.Combine(Path.GetTempPath(), Guid.NewGuid().ToString("N") & ".col")
+
+        Using AnswerFileDialog(col)
+            CallPrivate(frm, "btnSaveCol_Click_1", frm, EventArgs.Empty)
+        End Using
+
+        Dim doc As New XmlDocument()
+        doc.Load(col)
+        Assert.Equal("5 30", doc.SelectSingleNode("//delaymin").InnerText & " " & doc.SelectSingleNode("//delaymax").InnerText)
     End Sub
 
     <Fact>

@@ -48,7 +48,7 @@ Public Class MapTests
         Dim saved As String = PlannerDataTests.WriteGpx({43.0, 6.0}, {43.05, 6.1}, {43.1, 6.2})
         Dim naval As New frmAddNavalRoute()
         naval.Show()
-        Using AnswerFileDialog(CType(GetField(naval, "_openFileDialog1"), FileDialog), saved)
+        Using AnswerFileDialog(saved)
             CallPrivate(naval, "btnImpRoute_Click", Nothing, EventArgs.Empty)
         End Using
         Dim gpx As String = Path.Combine(Path.GetTempPath(), Guid.NewGuid().ToString("N") & ".gpx")
@@ -60,6 +60,31 @@ Public Class MapTests
         Assert.Equal({6.0, 6.1, 6.2}, PlannerData.Longitudes)
         Dim ends = XDocument.Load(gpx).Root.Elements().Where(Function(el) el.Name.LocalName = "wpt").Select(Function(el) el.Attribute("lat").Value & " " & el.Attribute("lon").Value)
         Assert.Equal({"43 6", "43.1 6.2"}, ends)
+        Using AnswerDialogs("Yes", New List(Of String))
+            naval.Close()
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub ClickAfterAnImportContinuesFromTheImportedLastPoint()
+        Dim saved As String = PlannerDataTests.WriteGpx({43.0, 6.0}, {43.1, 6.2})
+        Dim naval As New frmAddNavalRoute()
+        naval.Show()
+        Using AnswerFileDialog(saved)
+            CallPrivate(naval, "btnImpRoute_Click", Nothing, EventArgs.Empty)
+        End Using
+        Dim map As GMap.NET.WindowsForms.GMapControl = CType(GetField(naval, "_gMapControl1"), GMap.NET.WindowsForms.GMapControl)
+        map.Zoom = 10
+        map.Position = New GMap.NET.PointLatLng(43.1, 6.2)
+
+        ' About 15 km east of the last point: the next point is 9 km on, as between clicked points.
+        RightClick(map, "OnMouseDown", 131, 0)
+
+        Dim gpx As String = Path.Combine(Path.GetTempPath(), Guid.NewGuid().ToString("N") & ".gpx")
+        CallPrivate(naval, "SaveGpx", gpx)
+        PlannerData.ReadGpx(gpx)
+        Assert.Equal(3, PlannerData.Latitudes.Length)
+        Assert.Equal(9.0, PlannerData.DistanceKm(New OsmSharp.Math.Geo.GeoCoordinate(43.1, 6.2), New OsmSharp.Math.Geo.GeoCoordinate(PlannerData.Latitudes(2), PlannerData.Longitudes(2))), 3)
         Using AnswerDialogs("Yes", New List(Of String))
             naval.Close()
         End Using

@@ -22,6 +22,11 @@ Public Class MonitoringTests
 
         Assert.Equal({"Tanks 06:30:00"}, Rows(list))
         Assert.False(PlannerData.RouteChanged)
+        ' Added again under the same name, it replaces its tmp file and keeps its one row.
+        PlannerData.StartTime = "12:30:00"
+        PlannerData.RouteChanged = True
+        CallPrivate(frm, "Timer1_Tick", frm, EventArgs.Empty)
+        Assert.Equal({"Tanks 12:30:00"}, Rows(list))
 
         ' A click on the name cell opens its text box; leaving the box renames the file.
         ClickList(list, 5, list.Items(0).Bounds.Top + 2)
@@ -36,9 +41,16 @@ Public Class MonitoringTests
         End Using
 
         Assert.Empty(seen)
-        Assert.Equal({"Panzers 06:30:00"}, Rows(list))
+        Assert.Equal({"Panzers 12:30:00"}, Rows(list))
         Assert.True(File.Exists(Folder & "\tmp\Panzers.oob.xml"))
         Assert.False(File.Exists(Folder & "\tmp\Tanks.oob.xml"))
+
+        ' A message box shown during a mouse-down takes its mouse-up; a right-click then shows
+        ' only its menu and opens no editor.
+        list.Focus()
+        CallPrivate(list, "OnMouseDown", New MouseEventArgs(MouseButtons.Left, 1, 5, list.Items(0).Bounds.Bottom + 20, 0))
+        ClickList(list, 5, list.Items(0).Bounds.Top + 2, MouseButtons.Right)
+        Assert.False(editor.Visible)
 
         ' Main closes the active screen when it opens another: the monitor hides until the quit.
         frm.Close()

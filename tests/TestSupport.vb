@@ -32,10 +32,10 @@ Friend Module TestSupport
     End Function
 
     ''' <summary>
-    ''' Clicks a list at x, y as the mouse does (down, then up), which opens a cell's editor.
+    ''' Clicks a list at x, y as the mouse does (down, then up): a left click opens a cell's editor.
     ''' </summary>
-    Friend Sub ClickList(ByVal list As ListView, ByVal x As Integer, ByVal y As Integer)
-        Dim click As New MouseEventArgs(MouseButtons.Left, 1, x, y, 0)
+    Friend Sub ClickList(ByVal list As ListView, ByVal x As Integer, ByVal y As Integer, Optional ByVal button As MouseButtons = MouseButtons.Left)
+        Dim click As New MouseEventArgs(button, 1, x, y, 0)
         GetType(ListView).GetMethod("OnMouseDown", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(list, {click})
         GetType(ListView).GetMethod("OnMouseUp", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(list, {click})
     End Sub
@@ -63,19 +63,21 @@ Friend Module TestSupport
     End Function
 
     ''' <summary>
-    ''' Picks the given file in the dialog when it opens while the returned timer runs (Mono's
-    ''' dialog: its file name box and its Open or Save button).
+    ''' Picks the given file in the file dialog that opens while the returned timer runs (Mono's
+    ''' dialog form, its owner's file name box and its Open or Save button).
     ''' </summary>
-    Friend Function AnswerFileDialog(ByVal dialog As FileDialog, ByVal fileName As String) As Timer
+    Friend Function AnswerFileDialog(ByVal fileName As String) As Timer
         Dim answerer As New Timer With {.Interval = 100}
         AddHandler answerer.Tick,
             Sub()
-                Dim box As ComboBox = CType(GetType(FileDialog).GetField("fileNameComboBox", BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(dialog), ComboBox)
-                If box.Visible Then
-                    answerer.Stop()
-                    box.Text = fileName
-                    CType(GetType(FileDialog).GetField("openSaveButton", BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(dialog), Button).PerformClick()
-                End If
+                For Each frm As Form In Application.OpenForms.Cast(Of Form)().ToList()
+                    If frm.GetType().Name = "DialogForm" AndAlso frm.Visible Then
+                        answerer.Stop()
+                        Dim dialog As Object = GetField(frm, "owner")
+                        CType(GetType(FileDialog).GetField("fileNameComboBox", BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(dialog), ComboBox).Text = fileName
+                        CType(GetType(FileDialog).GetField("openSaveButton", BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(dialog), Button).PerformClick()
+                    End If
+                Next
             End Sub
         answerer.Start()
         Return answerer
