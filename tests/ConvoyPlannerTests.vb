@@ -8,6 +8,20 @@ Public Class ConvoyPlannerTests
         CType(GetField(frm, "comboBox1"), ComboBox).SelectedIndex = index
     End Sub
 
+    ''' <summary>
+    ''' Opens Create New Convoy on the stand-in simulator and selects each folder's first model.
+    ''' </summary>
+    Private Shared Function OpenWith(ByVal ParamArray folders As String()) As FrmFSXatWarConvoyPlanner
+        UseStandInSimulator()
+        Dim frm As New FrmFSXatWarConvoyPlanner()
+        frm.Show()
+        For Each folder As String In folders
+            Pick(frm, folder, 0)
+            CallPrivate(frm, "btnSelect_Click", Nothing, EventArgs.Empty)
+        Next
+        Return frm
+    End Function
+
     <Fact>
     Public Sub TwoRowColumnWithQuantityTwoSavesThreeUnits()
         UseStandInSimulator()
@@ -47,13 +61,7 @@ Public Class ConvoyPlannerTests
 
     <Fact>
     Public Sub SpeedCommittedWithEnterStaysInItsRowWhenTheRowIsMovedUp()
-        UseStandInSimulator()
-        Dim frm As New FrmFSXatWarConvoyPlanner()
-        frm.Show()
-        Pick(frm, "Supply_Truck", 0)
-        CallPrivate(frm, "btnSelect_Click", Nothing, EventArgs.Empty)
-        Pick(frm, "Light_Tank", 0)
-        CallPrivate(frm, "btnSelect_Click", Nothing, EventArgs.Empty)
+        Dim frm As FrmFSXatWarConvoyPlanner = OpenWith("Supply_Truck", "Light_Tank")
         Dim list As EditableListView = CType(GetField(frm, "listViewEx1"), EditableListView)
         ' A click on the second row's speed opens its text box; Enter writes 50 there.
         ClickList(list, list.Columns(0).Width + list.Columns(1).Width + 5, list.Items(1).Bounds.Top + 2)
@@ -87,11 +95,7 @@ Public Class ConvoyPlannerTests
 
     <Fact>
     Public Sub SavedColumnWithEmptyDelaysHoldsTheDefaultsTheScreenFillsIn()
-        UseStandInSimulator()
-        Dim frm As New FrmFSXatWarConvoyPlanner()
-        frm.Show()
-        Pick(frm, "Light_Tank", 0)
-        CallPrivate(frm, "btnSelect_Click", Nothing, EventArgs.Empty)
+        Dim frm As FrmFSXatWarConvoyPlanner = OpenWith("Light_Tank")
         CType(GetField(frm, "txtmin"), TextBox).Text = ""
         CType(GetField(frm, "txtmax"), TextBox).Text = ""
         Dim col As String = Path.Combine(Path.GetTempPath(), Guid.NewGuid().ToString("N") & ".col")
@@ -107,11 +111,7 @@ Public Class ConvoyPlannerTests
 
     <Fact>
     Public Sub RefusedQuitKeepsTheModelReadsComingBack()
-        UseStandInSimulator()
-        Dim frm As New FrmFSXatWarConvoyPlanner()
-        frm.Show()
-        Pick(frm, "Light_Tank", 0)
-        CallPrivate(frm, "btnSelect_Click", Nothing, EventArgs.Empty)
+        Dim frm As FrmFSXatWarConvoyPlanner = OpenWith("Light_Tank")
         Using AnswerDialogs("No", New List(Of String))
             frm.Close()
         End Using
