@@ -523,9 +523,9 @@ Public Class EditableListView
     End Sub
 
     Private Sub MaskedChangeTextHandler(ByVal sender As Object, ByVal e As EventArgs)
-        ' Handles the Leave event of the Masked Box
+        ' Handles the Leave event of the Masked Box. A box already hidden was committed.
         Try
-            If rowIndex <> -1 AndAlso columnIndex <> -1 Then
+            If rowIndex <> -1 AndAlso columnIndex <> -1 AndAlso mtbEditor.Visible Then
                 ' The raw text is stored before validation and is overwritten below if it is
                 ' invalid.
                 Me.Items(rowIndex).SubItems(columnIndex).Text = mtbEditor.Text

@@ -52,6 +52,25 @@ Public Class MonitoringTests
         ClickList(list, 5, list.Items(0).Bounds.Top + 2, MouseButtons.Right)
         Assert.False(editor.Visible)
 
+        ' A bad time right-clicked away is refused once; after its row's Delete, the hidden
+        ' box's late Leave leaves the next row as it was.
+        PlannerData.SelectedFileName = "Tigers"
+        PlannerData.StartTime = "09:30:00"
+        PlannerData.RouteChanged = True
+        CallPrivate(frm, "Timer1_Tick", frm, EventArgs.Empty)
+        list.Focus()
+        ClickList(list, list.Columns(0).Width + 5, list.Items(0).Bounds.Top + 2)
+        Dim timeBox As MaskedTextBox = CType(GetField(list, "mtbEditor"), MaskedTextBox)
+        Assert.True(timeBox.Visible)
+        timeBox.Text = "25:70:00"
+        Using AnswerDialogs("OK", seen)
+            ClickList(list, 5, list.Items(0).Bounds.Top + 2, MouseButtons.Right)
+            list.Items(0).Remove()
+            CallPrivate(list, "MaskedChangeTextHandler", timeBox, EventArgs.Empty)
+        End Using
+        Assert.Single(seen)
+        Assert.Equal({"Tigers 09:30:00"}, Rows(list))
+
         ' Main closes the active screen when it opens another: the monitor hides until the quit.
         frm.Close()
         Assert.False(frm.IsDisposed)
