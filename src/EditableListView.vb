@@ -448,7 +448,7 @@ Public Class EditableListView
                 ' opens no editor on its release, also when a message box took the last mouse up.
                 IsMouseDown = False
                 TextBoxChangeTextHandler(txtEditor, e)
-                If mtbEditor.Visible Then MaskedChangeTextHandler(mtbEditor, e)
+                MaskedChangeTextHandler(mtbEditor, e)
                 ' And evaluates both sides, so Columns(0) is read even when the list is empty.
                 ' With no columns the catch handles it.
                 If Items.Count > 0 And Columns(0).Text = "ID" Then
