@@ -64,9 +64,11 @@ Friend Module TestSupport
 
     ''' <summary>
     ''' Picks the given file in the file dialog that opens while the returned timer runs (Mono's
-    ''' dialog form, its owner's file name box and its Open or Save button).
+    ''' dialog form, its owner's file name box and its Open or Save button). Mono's dialog opens on
+    ''' the desktop folder and stops on a message box where that folder is missing.
     ''' </summary>
     Friend Function AnswerFileDialog(ByVal fileName As String) As Timer
+        Directory.CreateDirectory(Environment.GetFolderPath(Environment.SpecialFolder.DesktopDirectory))
         Dim answerer As New Timer With {.Interval = 100}
         AddHandler answerer.Tick,
             Sub()
