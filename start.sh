@@ -17,4 +17,4 @@ trap "kill $!" EXIT
 export http_proxy=http://127.0.0.1:$port/
 cd src/bin/Debug/net48
 export MONO_IOMAP=all
-if [ -n "${DISPLAY:-}" ]; then mono App.exe; else xvfb-run -a -s "-screen 0 1280x1024x24" mono App.exe; fi
+if [ -n "${DISPLAY:-}" ]; then mono App.exe; else xvfb-run -a -s "-screen 0 1280x1024x24 -ac" mono App.exe; fi
