@@ -562,7 +562,7 @@ Partial Public Class frmStartOnCarrier
   End Sub
 
   Private Sub txtlat_Validated(ByVal sender As Object, ByVal e As System.EventArgs)
-    If txtlat.Text <> "" Then
+    If IsNumber(txtlat.Text) Then
       gLatitudeUser = Convert.ToDouble(txtlat.Text)
     End If
     If txtlon.Text <> "" Then
@@ -577,7 +577,7 @@ Partial Public Class frmStartOnCarrier
   End Sub
 
   Private Sub txtlon_Validated(ByVal sender As Object, ByVal e As System.EventArgs)
-    If txtlon.Text <> "" Then
+    If IsNumber(txtlon.Text) Then
       gLongitudeUser = Convert.ToDouble(txtlon.Text)
     End If
     If txtlat.Text <> "" Then

@@ -186,6 +186,9 @@ Public Class MapTests
         CType(GetField(carrier, "cmbformation"), ComboBox).SelectedIndex = 1
 
         Assert.Equal(37.44, Double.Parse(CType(GetField(carrier, "txtlat"), TextBox).Text), 4)
+        ' A lone "." left in the latitude box, which its key filter lets through, keeps the position.
+        CType(GetField(carrier, "txtlat"), TextBox).Text = "."
+        CallPrivate(carrier, "txtlat_Validated", Nothing, EventArgs.Empty)
         CallPrivate(carrier, "btnValidChoice_Click", Nothing, EventArgs.Empty)
         Assert.Equal(37.44, CDbl(PlannerData.CarrierStartItems(2)), 4)
         Assert.Equal(15.29, CDbl(PlannerData.CarrierStartItems(3)), 1)
