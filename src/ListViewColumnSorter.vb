@@ -34,9 +34,9 @@ Public Class ListViewColumnSorter
 
         ' Compare  
         If listitem2.ListView.Sorting = SortOrder.Ascending Then
-            result = String.Compare(newstring, oldstring)
-        Else
             result = String.Compare(oldstring, newstring)
+        Else
+            result = String.Compare(newstring, oldstring)
         End If
 
         ' Remember the last sorted column

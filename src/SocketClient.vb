@@ -105,12 +105,13 @@ Friend Class SocketClient
         Try
             Dim state As StateObject = CType(ar.AsyncState, StateObject)
             Dim bytesRead As Integer = state.WorkSocket.EndReceive(ar)
-            Dim chars(bytesRead) As [Char]
+            If bytesRead = 0 Then Return 'The server closed the connection.
+            Dim chars(bytesRead - 1) As [Char]
             ' A new decoder per chunk means a UTF-8 character split between two reads is not
             ' rejoined.
             Dim utf8Decoder As Decoder = System.Text.Encoding.UTF8.GetDecoder()
-            utf8Decoder.GetChars(state.DataBuffer, 0, bytesRead, chars, 0)
-            Dim received As New [String](chars)
+            Dim charCount As Integer = utf8Decoder.GetChars(state.DataBuffer, 0, bytesRead, chars, 0)
+            Dim received As New [String](chars, 0, charCount)
             ' Throws NullReferenceException when no handler is attached, and that exception is not
             ' caught here.
             DataReceivedEvent.Invoke(received) 'Pass the received data to the subscribers
