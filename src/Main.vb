@@ -129,6 +129,7 @@ Public Class Main
                         Try
                             AutoUpdate.AutoUpdate.DownloadUpdate()
                         Catch ex As Exception
+                            isforthewar = False
                             MessageBox.Show(ex.Message, ex.GetType().ToString(), MessageBoxButtons.OK, MessageBoxIcon.Error)
                         End Try
                     End If
@@ -137,7 +138,7 @@ Public Class Main
         End If
     End Sub
     Private Sub btnRCE_Click(sender As Object, e As EventArgs)
-        AutoUpdate.AutoUpdate.Start("http://rbsoft.org/updates/right-click-enhancer.xml")
+        AutoUpdate.AutoUpdate.Start("http://update.example/CCP/update.xml")
     End Sub
     ''' <summary>
     ''' Buttons on main form
@@ -200,8 +201,8 @@ Public Class Main
             Me.Height = CInt(642 * CurrentAutoScaleDimensions.Height / 13)
             HideChilds()
             Dim pinvoke As Integer = CInt(richTextBox1.Handle)
-            WindowApi.GetWindowLong(pinvoke, -20)
-            WindowApi.SetWindowLong(pinvoke, -20, 32)
+            Dim exStyle As Integer = WindowApi.GetWindowLong(pinvoke, -20)
+            WindowApi.SetWindowLong(pinvoke, -20, exStyle Or 32)
             richTextBox1.Visible = True
             EnableNowFright(False)
             EnableBtnDlyConvoy(False)

@@ -36,7 +36,7 @@ Friend Class WindowApi
 	''' SC_ values go in SendMessage's wParam alongside WM_SYSCOMMAND.
 	''' </summary>
 	Public Const SC_MAXIMIZE As Integer = &HF030 'Constant for Maximize Window
-	Public Const SC_MINIMIZE As Integer = &H20 'Constant for Minimize Window
+	Public Const SC_MINIMIZE As Integer = &HF020 'Constant for Minimize Window
 	Public Const GWL_EXSTYLE As Integer = -20 'Constant for Extended Window Style
 	
 	Private Const NoResizeFlag As Integer = &H80 'Flag for cannot resize
