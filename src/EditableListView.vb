@@ -415,7 +415,9 @@ Public Class EditableListView
         Next
 
         ' Fix truncates the measured pixel width, e.g. 87.6 becomes 87.
-        Return CInt(Fix(CreateGraphics().MeasureString(longest, Font).Width))
+        Using g As Graphics = CreateGraphics()
+            Return CInt(Fix(g.MeasureString(longest, Font).Width))
+        End Using
     End Function
 
     Private Function GetPosition(ByVal item As Position) As Position
@@ -529,13 +531,11 @@ Public Class EditableListView
                 ' The raw text is stored before validation and is overwritten below if it is
                 ' invalid.
                 Me.Items(rowIndex).SubItems(columnIndex).Text = mtbEditor.Text
-                ' An entirely blank mask falls back to 00:00:00.
-                If mtbEditor.Text <> "  :  :" Then
+                ' A blank or partly filled mask falls back to 00:00:00.
+                If mtbEditor.MaskCompleted Then
 
                     Dim strHour As String = mtbEditor.Text
                     Dim hour As String() = strHour.Split(New Char() {":"c})
-                    ' A partly filled field makes Integer.Parse throw; the catch leaves the raw
-                    ' text in the cell and the box shown.
                     Dim myHour As Integer = Integer.Parse(hour(0).Trim())
                     Dim myMin As Integer = Integer.Parse(hour(1).Trim())
                     Dim mySec As Integer = Integer.Parse(hour(2).Trim())

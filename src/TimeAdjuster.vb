@@ -50,11 +50,12 @@ Public Class TimeAdjuster
             Dim endPoint As New System.Net.IPEndPoint(addresses(0), 123)
 
             ' Connection
-            Dim ntpSocket As New System.Net.Sockets.Socket(System.Net.Sockets.AddressFamily.InterNetwork, System.Net.Sockets.SocketType.Dgram, System.Net.Sockets.ProtocolType.Udp)
-            ntpSocket.Connect(endPoint)
-            ntpSocket.Send(ntpData)
-            ntpSocket.Receive(ntpData)
-            ntpSocket.Close()
+            Using ntpSocket As New System.Net.Sockets.Socket(System.Net.Sockets.AddressFamily.InterNetwork, System.Net.Sockets.SocketType.Dgram, System.Net.Sockets.ProtocolType.Udp)
+                ntpSocket.ReceiveTimeout = 3000
+                ntpSocket.Connect(endPoint)
+                ntpSocket.Send(ntpData)
+                ntpSocket.Receive(ntpData)
+            End Using
             ' Bytes 40-47 hold big-endian seconds since 1900 and a fraction in units of 2^-32 s. A
             ' fraction of &H80000000 adds 500 ms.
             Dim intPart As ULong = CULng(ntpData(40)) << 24 Or CULng(ntpData(41)) << 16 Or CULng(ntpData(42)) << 8 Or ntpData(43)

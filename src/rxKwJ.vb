@@ -136,25 +136,25 @@ Friend Class PlannerData
         WaypointFile = filePath
         Dim lineNumber As Integer = 1
         Dim line As String
-        Dim reader As New System.IO.StreamReader(WaypointFile)
-        line = reader.ReadLine()
-        Do While line IsNot Nothing
-            ' Only the first two lines are used; any later lines are read and ignored.
-            If lineNumber = 1 Then
-                line = line.Replace("Lat=", "")
-                ' An empty field, such as one left by a trailing ";", makes Double.Parse throw
-                ' FormatException.
-                Latitudes = System.Array.ConvertAll(Of String, Double)(line.ToString().Split(";"c), New Converter(Of String, Double)(AddressOf Double.Parse))
-
-            End If
-            If lineNumber = 2 Then
-                line = line.Replace("Long=", "")
-                Longitudes = System.Array.ConvertAll(Of String, Double)(line.ToString().Split(";"c), New Converter(Of String, Double)(AddressOf Double.Parse))
-            End If
-            lineNumber = lineNumber + 1
+        Using reader As New System.IO.StreamReader(WaypointFile)
             line = reader.ReadLine()
-        Loop
-        reader.Close()
+            Do While line IsNot Nothing
+                ' Only the first two lines are used; any later lines are read and ignored.
+                If lineNumber = 1 Then
+                    line = line.Replace("Lat=", "")
+                    ' An empty field, such as one left by a trailing ";", makes Double.Parse throw
+                    ' FormatException.
+                    Latitudes = System.Array.ConvertAll(Of String, Double)(line.ToString().Split(";"c), New Converter(Of String, Double)(AddressOf Double.Parse))
+
+                End If
+                If lineNumber = 2 Then
+                    line = line.Replace("Long=", "")
+                    Longitudes = System.Array.ConvertAll(Of String, Double)(line.ToString().Split(";"c), New Converter(Of String, Double)(AddressOf Double.Parse))
+                End If
+                lineNumber = lineNumber + 1
+                line = reader.ReadLine()
+            Loop
+        End Using
         Dim lastIndex As Integer = Latitudes.Length - 1
 
 
@@ -441,12 +441,13 @@ Friend Class PlannerData
     End Function
 
 
+    Private Shared ReadOnly betweenRandom As New System.Random()
+
     Public Shared Function RandomBetween(ByVal minValue As Double, ByVal maxValue As Double) As Double
         ' Random number between 2 double
-        Dim rnd As New System.Random()
 
         ' The result lies in [minValue, maxValue).
-        Return rnd.NextDouble() * (maxValue - minValue) + minValue
+        Return betweenRandom.NextDouble() * (maxValue - minValue) + minValue
     End Function
 
 
