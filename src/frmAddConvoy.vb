@@ -447,9 +447,6 @@ Public Class frmAddConvoy
                 MessageBox.Show("The selected file name is not valid.")
                 Exit Sub
             End If
-            ' The download replaces every file directly in the Missions folder, but not its
-            ' subfolders.
-            System.IO.Directory.GetFiles(extractPath).ToList().ForEach(AddressOf File.Delete)
             Dim myWebClient As New WebClient
             Dim FilePath As String = Nothing
             FilePath = downloadUrl + zipName
@@ -457,7 +454,17 @@ Public Class frmAddConvoy
             If Not (IO.Directory.Exists(missionsPath)) Then
                 IO.Directory.CreateDirectory(missionsPath)
             End If
-            myWebClient.DownloadFile(FilePath, missionsPath + zipName)
+            Try
+                myWebClient.DownloadFile(FilePath, missionsPath + zipName)
+            Catch ex As WebException
+                MessageBox.Show(ex.Message)
+                Exit Sub
+            Finally
+                myWebClient.Dispose()
+            End Try
+            ' The download replaces every other file directly in the Missions folder, but not its
+            ' subfolders.
+            System.IO.Directory.GetFiles(extractPath).Where(Function(p) Path.GetFileName(p) <> zipName).ToList().ForEach(AddressOf File.Delete)
 
             ExtractMission(zipName)
 

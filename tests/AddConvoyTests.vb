@@ -113,7 +113,7 @@ Public Class AddConvoyTests
     End Sub
 
     <Fact>
-    Public Sub GetWithNoMissionSelectedKeepsTheMissionFetchedBefore()
+    Public Sub GetWithNoMissionSelectedOrAFailedDownloadKeepsTheMissionFetchedBefore()
         Dim kept As String = Path.Combine(Folder, "Missions\Start_Hours.txt")
         File.WriteAllText(kept, "Alpha;08:15:00")
         Dim frm As New frmAddConvoy()
@@ -121,9 +121,15 @@ Public Class AddConvoyTests
 
         Using AnswerDialogs("OK", seen)
             CallPrivate(frm, "Button2_Click_1", frm, EventArgs.Empty)
+            ' A listed mission whose server no longer answers.
+            GetType(frmAddConvoy).GetField("downloadUrl", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).SetValue(frm, "http://127.0.0.1:1/Download/")
+            CType(GetField(frm, "listBox1"), ListBox).Items.Add("Mission1")
+            CType(GetField(frm, "listBox1"), ListBox).SelectedIndex = 0
+            CallPrivate(frm, "Button2_Click_1", frm, EventArgs.Empty)
         End Using
 
-        Assert.Equal({": You must select one file in the list before to get it."}, seen)
+        Assert.Equal(": You must select one file in the list before to get it.", seen(0))
+        Assert.Equal(2, seen.Count)
         Assert.True(File.Exists(kept))
     End Sub
 
