@@ -390,13 +390,11 @@ Public Class frmAddConvoy
     Private Sub Button6_Click(sender As Object, e As EventArgs)
 
 
-        If txtServerIP.Text <> "" AndAlso txtPort.Text <> "" Then
-            ' The IP and port are saved to config.ini before the port is parsed, and a non-numeric
-            ' port throws FormatException at Convert.ToInt32.
+        ' A port that is not a whole number counts as missing, so nothing is saved to config.ini.
+        If txtServerIP.Text <> "" AndAlso Integer.TryParse(txtPort.Text, serverPort) Then
             iniFile.WriteValue("HTTPClient", "IP", txtServerIP.Text)
             iniFile.WriteValue("HTTPClient", "Port", txtPort.Text)
             serverIP = txtServerIP.Text
-            serverPort = Convert.ToInt32(txtPort.Text)
 
             downloadUrl = "http://" & serverIP & ":" & serverPort & "/Download/"
 

@@ -133,4 +133,21 @@ Public Class AddConvoyTests
         Assert.True(File.Exists(kept))
     End Sub
 
+    <Fact>
+    Public Sub ConnectWithANonNumericPortAsksForThePortAndSavesNothing()
+        Dim config As New IniFile(Folder & "\config.ini")
+        config.WriteValue("HTTPClient", "Port", "8400")
+        Dim frm As New frmAddConvoy()
+        CType(GetField(frm, "txtServerIP"), TextBox).Text = "127.0.0.1"
+        CType(GetField(frm, "txtPort"), TextBox).Text = "84OO"
+        Dim seen As New List(Of String)
+
+        Using AnswerDialogs("OK", seen)
+            CallPrivate(frm, "Button6_Click", frm, EventArgs.Empty)
+        End Using
+
+        Assert.Equal({": You must enter 'IP adress' and 'HTTP Port'."}, seen)
+        Assert.Equal("8400", config.GetValue("HTTPClient", "Port").ToString())
+    End Sub
+
 End Class
