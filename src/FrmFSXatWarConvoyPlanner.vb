@@ -59,6 +59,11 @@ Partial Public Class FrmFSXatWarConvoyPlanner
     End Sub
 
     Private Sub btnSelect_Click(sender As Object, e As EventArgs)
+        ' A variant of the combo's list must be chosen: its index picks the .mdl path.
+        If comboBox1.SelectedIndex < 0 Then
+            MessageBox.Show("You must select a vehicle before to add it.", "Error", MessageBoxButtons.OK, MessageBoxIcon.Error)
+            Exit Sub
+        End If
         If treeView1.SelectedNode IsNot Nothing Then
             ' There are six fields for the four visible columns. Index 4 carries the .mdl path and
             ' index 5 the combo's SelectedText.
@@ -78,7 +83,6 @@ Partial Public Class FrmFSXatWarConvoyPlanner
             Else
                 lvi(3) = txtDefVeh.Text
             End If
-            ' SelectedIndex must be a valid index into modelPaths; with -1 this throws.
             lvi(4) = modelPaths(comboBox1.SelectedIndex).ToString
             lvi(5) = comboBox1.SelectedText.ToString
             Dim item As New ListViewItem(lvi)

@@ -27,6 +27,14 @@ Public Class ConvoyPlannerTests
         UseStandInSimulator()
         Dim frm As New FrmFSXatWarConvoyPlanner()
         frm.Show()
+        ' Select with the root chosen and no vehicle yet adds nothing.
+        Dim tree As TreeView = CType(GetField(frm, "treeView1"), TreeView)
+        tree.SelectedNode = tree.Nodes(0)
+        Dim refused As New List(Of String)
+        Using AnswerDialogs("OK", refused)
+            CallPrivate(frm, "btnSelect_Click", Nothing, EventArgs.Empty)
+        End Using
+        Assert.Equal({"Error: You must select a vehicle before to add it."}, refused)
         Pick(frm, "Supply_Truck", 1)
         ' The stand-in renderer has read the .mdl and told the form, which ends the wait cursor.
         Assert.False(frm.UseWaitCursor)
