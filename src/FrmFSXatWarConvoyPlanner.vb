@@ -278,10 +278,12 @@ Partial Public Class FrmFSXatWarConvoyPlanner
                 ' Answering No here leaves before the .col file is checked or written.
                 If File.Exists(gpxPath) Then
                     If MessageBox.Show("File " & gpxPath & "already exists. Do you want to replace it ?", "Confirm replace", MessageBoxButtons.YesNo) = DialogResult.Yes Then
-                        File.Copy(PlannerData.WaypointFile, gpxPath)
+                        File.Copy(PlannerData.WaypointFile, gpxPath, True)
                     Else
                         Exit Sub
                     End If
+                Else
+                    File.Copy(PlannerData.WaypointFile, gpxPath)
                 End If
                 If File.Exists(colPath) Then
                     If MessageBox.Show("File " & colPath & "already exists. Do you want to replace it ?", "Confirm replace", MessageBoxButtons.YesNo) = DialogResult.Yes Then
@@ -290,6 +292,9 @@ Partial Public Class FrmFSXatWarConvoyPlanner
 
                     Else : Exit Sub
                     End If
+                Else
+                    SavingColumn(colPath)
+                    Close()
                 End If
 
 

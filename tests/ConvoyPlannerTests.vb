@@ -118,6 +118,35 @@ Public Class ConvoyPlannerTests
     End Sub
 
     <Fact>
+    Public Sub SaveColumnAndRouteWritesNewFilesAndReplacesTheOldOnes()
+        Dim gpx As String = PlannerDataTests.WriteGpx({48.0, 2.0}, {48.01, 2.0})
+        PlannerData.ReadGpx(gpx)
+        PlannerData.WaypointFile = gpx
+        Dim name As String = Guid.NewGuid().ToString("N")
+        Dim route As String = Application.StartupPath & "\Routes\Ground\" & name & ".gpx"
+        Dim col As String = Application.StartupPath & "\Columns\Ground\" & name & ".col"
+        Directory.CreateDirectory(Path.GetDirectoryName(route))
+        Directory.CreateDirectory(Path.GetDirectoryName(col))
+
+        ' The first save finds neither file; the second replaces both once confirmed.
+        For Each old As String In {Nothing, "old"}
+            If old IsNot Nothing Then File.WriteAllText(route, old) : File.WriteAllText(col, old)
+            Dim oob As String = Path.Combine(Path.GetTempPath(), name & ".oob.xml")
+            File.Delete(oob)
+            Dim frm As FrmFSXatWarConvoyPlanner = OpenWith("Light_Tank")
+            Using answers As Timer = AnswerDialogs("Yes", New List(Of String)), dialog As Timer = AnswerFileDialog(oob)
+                CallPrivate(frm, "button1_Click", frm, EventArgs.Empty)
+            End Using
+
+            Assert.Equal(File.ReadAllText(gpx), File.ReadAllText(route))
+            Dim doc As New XmlDocument()
+            doc.Load(col)
+            Assert.Equal("Light Tank", doc.SelectSingleNode("//modelName").InnerText)
+            Assert.True(frm.IsDisposed)
+        Next
+    End Sub
+
+    <Fact>
     Public Sub RefusedQuitKeepsTheModelReadsComingBack()
         Dim frm As FrmFSXatWarConvoyPlanner = OpenWith("Light_Tank")
         Using AnswerDialogs("No", New List(Of String))
