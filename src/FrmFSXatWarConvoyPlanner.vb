@@ -317,10 +317,10 @@ Partial Public Class FrmFSXatWarConvoyPlanner
             PlannerData.VehicleCount = PlannerData.VehicleCount + Convert.ToInt16(quant)
             For kh = 0 To Convert.ToInt32(quant) - 1
                 gpxStringBuilder.Append("<GroundUnitCool>" & Environment.NewLine)
-                gpxStringBuilder.Append("<modelName>" & listViewEx1.Items(z).SubItems(1).Text & "</modelName>" & Environment.NewLine)
-                gpxStringBuilder.Append("<ktsSpeed>" & listViewEx1.Items(z).SubItems(2).Text & "</ktsSpeed>" & Environment.NewLine)
-                gpxStringBuilder.Append("<delaymin>" & txtmin.Text & "</delaymin>" & Environment.NewLine)
-                gpxStringBuilder.Append("<delaymax>" & txtmax.Text & "</delaymax>" & Environment.NewLine)
+                gpxStringBuilder.Append("<modelName>" & Security.SecurityElement.Escape(listViewEx1.Items(z).SubItems(1).Text) & "</modelName>" & Environment.NewLine)
+                gpxStringBuilder.Append("<ktsSpeed>" & Security.SecurityElement.Escape(listViewEx1.Items(z).SubItems(2).Text) & "</ktsSpeed>" & Environment.NewLine)
+                gpxStringBuilder.Append("<delaymin>" & Security.SecurityElement.Escape(txtmin.Text) & "</delaymin>" & Environment.NewLine)
+                gpxStringBuilder.Append("<delaymax>" & Security.SecurityElement.Escape(txtmax.Text) & "</delaymax>" & Environment.NewLine)
                 gpxStringBuilder.Append("</GroundUnitCool>" & Environment.NewLine)
             Next
         Next
