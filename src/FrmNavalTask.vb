@@ -110,7 +110,7 @@ Partial Public Class FrmNavalTask
         colBuilder.Append("<boatUnits>" & Environment.NewLine)
         For z = 0 To listViewEx1.Items.Count - 1
             colBuilder.Append("<BoatUnitCool>" & Environment.NewLine)
-            colBuilder.Append("<modelName>" & listViewEx1.Items(z).SubItems(1).Text & "</modelName>" & Environment.NewLine)
+            colBuilder.Append("<modelName>" & Security.SecurityElement.Escape(listViewEx1.Items(z).SubItems(1).Text) & "</modelName>" & Environment.NewLine)
             colBuilder.Append("<ktsSpeed>" & listViewEx1.Items(z).SubItems(2).Text & "</ktsSpeed>" & Environment.NewLine)
             colBuilder.Append("<angle>" & listViewEx1.Items(z).SubItems(3).Text & "</angle>" & Environment.NewLine)
             colBuilder.Append("<distance>" & listViewEx1.Items(z).SubItems(4).Text & "</distance>" & Environment.NewLine)

@@ -281,7 +281,7 @@ Friend Class PlannerData
             For unitIndex = 0 To VehicleCount - 1
 
                 UnitsXml.AppendLine("<GroundUnitCool>")
-                UnitsXml.AppendLine("<modelName>" & ModelNames(unitIndex) & "</modelName>")
+                UnitsXml.AppendLine("<modelName>" & Security.SecurityElement.Escape(ModelNames(unitIndex)) & "</modelName>")
                 UnitsXml.AppendLine("<position>")
 
                 If unitIndex = 0 Then
@@ -356,7 +356,7 @@ Friend Class PlannerData
             For boatcount = 0 To VehicleCount - 1
 
                 UnitsXml.AppendLine("<BoatUnitCool>")
-                UnitsXml.AppendLine("<modelName>" & ModelNames(boatcount) & "</modelName>")
+                UnitsXml.AppendLine("<modelName>" & Security.SecurityElement.Escape(ModelNames(boatcount)) & "</modelName>")
                 UnitsXml.AppendLine("<position>")
 
                 If boatcount = 0 Then
