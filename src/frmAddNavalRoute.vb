@@ -243,6 +243,14 @@ Partial Public Class frmAddNavalRoute
 
   Private Sub gMapControl1_MouseDown(ByVal sender As System.Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles gMapControl1.MouseDown
     If e.Button = MouseButtons.Right Then ' create new waypoint
+      If txtdist.Text <> "" Then
+        Dim spacing As Double
+        If Not Double.TryParse(txtdist.Text, spacing) OrElse spacing <= 0 Then
+          MessageBox.Show("The distance between 2 waypoints must be a number above 0.", "Warning", MessageBoxButtons.OK, MessageBoxIcon.Warning)
+          Return
+        End If
+        waypointDistance = spacing
+      End If
       ' Counts clicked points only, not the intermediate points from AddIntermediatePoints. Saving
       ' becomes possible from the second click.
       waypointCount = waypointCount + 1
@@ -261,17 +269,16 @@ Partial Public Class frmAddNavalRoute
       Dim newCoord As GeoCoordinate
       Dim pointDistance As Double
       newCoord = New GeoCoordinate(B1.Position.Lat, B1.Position.Lng)
-      If txtdist.Text <> "" Then waypointDistance = Convert.ToDouble(txtdist.Text)
 
       If lastPoint <> Nothing Then
         pointDistance = PlannerData.DistanceKm(lastPoint, newCoord)
         If pointDistance > waypointDistance Then
           AddIntermediatePoints(lastPoint, newCoord)
-        Else
-          latitudes.Append(gMapControl1.FromLocalToLatLng(e.X, e.Y).Lat.ToString & ";")
-          longitudes.Append(gMapControl1.FromLocalToLatLng(e.X, e.Y).Lng.ToString() & ";")
-          lastPoint = New GeoCoordinate(gMapControl1.FromLocalToLatLng(e.X, e.Y).Lat, gMapControl1.FromLocalToLatLng(e.X, e.Y).Lng)
         End If
+        ' The clicked point itself follows the points stepped toward it.
+        latitudes.Append(gMapControl1.FromLocalToLatLng(e.X, e.Y).Lat.ToString & ";")
+        longitudes.Append(gMapControl1.FromLocalToLatLng(e.X, e.Y).Lng.ToString() & ";")
+        lastPoint = New GeoCoordinate(gMapControl1.FromLocalToLatLng(e.X, e.Y).Lat, gMapControl1.FromLocalToLatLng(e.X, e.Y).Lng)
       Else
         latitudes.Append(gMapControl1.FromLocalToLatLng(e.X, e.Y).Lat.ToString & ";")
         longitudes.Append(gMapControl1.FromLocalToLatLng(e.X, e.Y).Lng.ToString() & ";")

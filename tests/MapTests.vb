@@ -26,8 +26,9 @@ Public Class MapTests
         CallPrivate(naval, "SaveGpx", gpx)
 
         PlannerData.ReadGpx(gpx)
-        ' The default distance is 9 km: points at 9, 18, 27 and 36 km after the first click.
-        Assert.Equal(5, PlannerData.Latitudes.Length)
+        ' The default distance is 9 km: points at 9, 18, 27 and 36 km after the first click, then
+        ' the second click.
+        Assert.Equal(6, PlannerData.Latitudes.Length)
         For i As Integer = 1 To 4
             Assert.Equal(9.0, PlannerData.DistanceKm(New OsmSharp.Math.Geo.GeoCoordinate(PlannerData.Latitudes(i - 1), PlannerData.Longitudes(i - 1)),
                                                      New OsmSharp.Math.Geo.GeoCoordinate(PlannerData.Latitudes(i), PlannerData.Longitudes(i))), 3)
@@ -36,8 +37,18 @@ Public Class MapTests
         Assert.Equal(clicked.Lng, PlannerData.Longitudes(0), 9)
         Dim ends = XDocument.Load(gpx).Root.Elements().Where(Function(el) el.Name.LocalName = "wpt").ToList()
         Assert.Equal(map.FromLocalToLatLng(map.Width \ 2 + 131, map.Height \ 2).Lng, Double.Parse(ends(1).Attribute("lon").Value), 9)
+        Assert.Equal(Double.Parse(ends(1).Attribute("lon").Value), PlannerData.Longitudes(5), 9)
 
+        ' A distance that is not a number above 0 is refused, and the click adds no point.
         Dim seen As New List(Of String)
+        Using AnswerDialogs("OK", seen)
+            For Each distance As String In {"nine", "0"}
+                CType(GetField(naval, "_txtdist"), TextBox).Text = distance
+                RightClick(map, "OnMouseDown", 0, 100)
+            Next
+        End Using
+        Assert.Equal(2, seen.Count)
+        Assert.Equal(2, map.Overlays(0).Markers.Count)
         Using AnswerDialogs("Yes", seen)
             naval.Close()
         End Using
@@ -83,8 +94,9 @@ Public Class MapTests
         Dim gpx As String = Path.Combine(Path.GetTempPath(), Guid.NewGuid().ToString("N") & ".gpx")
         CallPrivate(naval, "SaveGpx", gpx)
         PlannerData.ReadGpx(gpx)
-        Assert.Equal(3, PlannerData.Latitudes.Length)
+        Assert.Equal(4, PlannerData.Latitudes.Length)
         Assert.Equal(9.0, PlannerData.DistanceKm(New OsmSharp.Math.Geo.GeoCoordinate(43.1, 6.2), New OsmSharp.Math.Geo.GeoCoordinate(PlannerData.Latitudes(2), PlannerData.Longitudes(2))), 3)
+        Assert.Equal(map.FromLocalToLatLng(map.Width \ 2 + 131, map.Height \ 2).Lng, PlannerData.Longitudes(3), 9)
         Using AnswerDialogs("Yes", New List(Of String))
             naval.Close()
         End Using
