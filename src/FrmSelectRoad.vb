@@ -65,20 +65,23 @@ Public Class FrmSelectRoad
 
             ' load the interpreter as a file from file system;
             ' the interpreter can also be loaded from an embedded resource.
-            Dim interpreter As MapCSSInterpreter = New MapCSSInterpreter(CType(New FileInfo("default.mapcss").OpenRead(),
-                                                                                               Global.System.IO.Stream),
-                                                                             New MapCSSDictionaryImageSource())
+            Dim styleStream As Stream = New FileInfo("default.mapcss").OpenRead()
+            Dim interpreter As MapCSSInterpreter = New MapCSSInterpreter(styleStream, New MapCSSDictionaryImageSource())
+            styleStream.Close()
 
             ' create the map.
             Dim myMap As OsmSharp.UI.Map.Map = New OsmSharp.UI.Map.Map()
             Me.Refresh()
             ' create router.
-            _router = Router.CreateLiveFrom(New PBFOsmStreamSource(New FileInfo(PlannerData.MapPath).OpenRead()),
-                                            New OsmRoutingInterpreter())
+            Dim routerStream As Stream = New FileInfo(PlannerData.MapPath).OpenRead()
+            _router = Router.CreateLiveFrom(New PBFOsmStreamSource(routerStream), New OsmRoutingInterpreter())
+            routerStream.Close()
 
             ' The PBF file is opened a second time and loaded into memory for drawing. The router
-            ' reads its own stream of the same file.
-            Dim dsro As MemoryDataSource = MemoryDataSource.CreateFromPBFStream(New FileInfo(PlannerData.MapPath).OpenRead())
+            ' has read its own stream of the same file.
+            Dim mapStream As Stream = New FileInfo(PlannerData.MapPath).OpenRead()
+            Dim dsro As MemoryDataSource = MemoryDataSource.CreateFromPBFStream(mapStream)
+            mapStream.Close()
 
             myMap.AddLayer(New LayerOsm(dsro, interpreter, myMap.Projection))
 
@@ -116,6 +119,8 @@ Public Class FrmSelectRoad
 
         Catch ex As Exception
             MessageBox.Show("Error Form2 OnLoad : " & ex.Message)
+            ' Without its map, style, router or layers the form cannot be used: it closes once shown.
+            BeginInvoke(New MethodInvoker(AddressOf Close))
         End Try
     End Sub
 
@@ -375,12 +380,13 @@ Public Class FrmSelectRoad
 
 #Region "External Call"
     Public Shared Sub ShowMe(ByVal osmLoad As String)
+        ' The map is taken first: the constructor names the form after it and OnLoad opens it.
+        PlannerData.ReadOsmFile(osmLoad)
         Dim frm = New FrmSelectRoad()
         ' Show runs OnLoad, which creates the router and layers that DrawMap uses, so it must come
-        ' before DrawMap.
+        ' before DrawMap. A form whose load failed has no router.
         frm.Show()
-        PlannerData.ReadOsmFile(osmLoad)
-        frm.DrawMap()
+        If frm._router IsNot Nothing Then frm.DrawMap()
     End Sub
 
     Public Sub DrawMap()
@@ -392,11 +398,12 @@ Public Class FrmSelectRoad
         _layerPoints.AddPoint(mapControl1.MapCenter, 7.0F, SimpleColor.FromKnownColor(OsmSharp.UI.KnownColor.Green).Value)
 
         Dim pointCenter As RouterPoint = _router.[Resolve](Vehicle.Car, mapControl1.MapCenter)
-        points.Add(pointCenter)
+        ' A position too far from any road resolves to nothing, and no route is drawn from it.
+        If pointCenter IsNot Nothing Then points.Add(pointCenter)
 
         Dim pointDestination As RouterPoint = _router.[Resolve](Vehicle.Car, PlannerData.RouteEnd)
 
-        If pointDestination IsNot Nothing Then
+        If pointCenter IsNot Nothing And pointDestination IsNot Nothing Then
             points.Add(pointDestination)
             _layerPoints.AddPoint(PlannerData.RouteEnd, 15.0F, SimpleColor.FromKnownColor(OsmSharp.UI.KnownColor.Black).Value)
             _layerPoints.AddPoint(PlannerData.RouteEnd, 7.0F, SimpleColor.FromKnownColor(OsmSharp.UI.KnownColor.Red).Value)

@@ -141,7 +141,14 @@ Public Class MapTests
         Assert.True(PlannerData.Latitudes(1) > 48.8566)
         Assert.Equal(endLon, PlannerData.RouteEnd.Longitude, 9)
 
-        Dim seen As New List(Of String)
+        ' A map that cannot be opened closes the road screen after its message.
+        Using AnswerDialogs("OK", seen)
+            FrmSelectRoad.ShowMe(Path.Combine(dir, "missing.pbf"))
+            Application.DoEvents()
+        End Using
+        Assert.StartsWith(": Error Form2 OnLoad", seen.Last())
+        Assert.True(Application.OpenForms.OfType(Of FrmSelectRoad)().All(Function(f) f.IsDisposed))
+
         Using AnswerDialogs("Yes", seen)
             route.Close()
         End Using
