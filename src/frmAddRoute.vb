@@ -74,6 +74,9 @@ Public Partial Class frmAddRoute
                         MessageBox.Show("You must select a start point before to load map", "Warning", MessageBoxButtons.OK, MessageBoxIcon.Warning)
                         Return
                     End If
+                Else
+                    MessageBox.Show("You must select a start point before to load map", "Warning", MessageBoxButtons.OK, MessageBoxIcon.Warning)
+                    Return
                 End If
                 btnSaveRoute.Enabled = True
                 PlannerData.MapPath = textBox6.Text
@@ -132,7 +135,7 @@ Public Partial Class frmAddRoute
         If dlgResult = Windows.Forms.DialogResult.OK Then
             listViewItinerary.Items.Clear()
             PlannerData.ResetWaypoints()
-            If Path.GetExtension(OfdItinerary.FileName) = ".gpx" Then
+            If Path.GetExtension(OfdItinerary.FileName).ToLower() = ".gpx" Then
                 PlannerData.ReadGpx(OfdItinerary.FileName, "")
                 ' The start and end points are the first and last track points. For example, a
                 ' 120-point track gives an nbEle of 119.
@@ -188,9 +191,9 @@ Public Partial Class frmAddRoute
             Dim selectedFile As String = OfdItinerary.FileName
             Dim extension As String = Path.GetExtension(selectedFile)
 
-            ' The extension test is case-sensitive. An .osm map is converted and stored by
-            ' ConvertOsmToPbf; any other file is stored as chosen.
-            If extension = ".osm" Then
+            ' An .osm map, in any case, is converted and stored by ConvertOsmToPbf; any other file
+            ' is stored as chosen.
+            If extension.ToLower() = ".osm" Then
                 ConvertOsmToPbf(selectedFile)
             Else
                 textBox6.Text = OfdItinerary.FileName
@@ -241,10 +244,12 @@ Public Partial Class frmAddRoute
             injectProcess.WaitForExit()
             Dim injectionExitCode As Integer = injectProcess.ExitCode
 
-            ' A nonzero exit code only shows a message. The temp file is still deleted and the
-            ' .pbf path is still stored.
+            ' A nonzero exit code shows a message, and the .pbf path is not stored.
             If injectionExitCode <> 0 Then
+                File.Delete(Application.StartupPath & "\tempo.osm")
+                toolStripLabel1.Text = ""
                 MessageBox.Show("Error during conversion in pbf file")
+                Return
             End If
 
         Finally
@@ -382,9 +387,10 @@ Public Partial Class frmAddRoute
     End Sub
 
     Private Sub textBox6_TextChanged(ByVal sender As Object, ByVal e As EventArgs)
-        ' Every "pbf" in the path is replaced, including any in folder names. For example,
-        ' C:\maps\paris.pbf becomes C:\maps\paris.ini.
-        Dim iniMap As String = textBox6.Text.Replace("pbf", "ini")
+        ' The map's ".pbf" extension, in any case, becomes ".ini". For example, C:\maps\paris.pbf
+        ' becomes C:\maps\paris.ini.
+        Dim iniMap As String = textBox6.Text
+        If iniMap.ToLower().EndsWith(".pbf") Then iniMap = iniMap.Substring(0, iniMap.Length - 4) & ".ini"
         Dim ini As New IniFile(iniMap)
         If File.Exists(iniMap) Then
             ' The region read here is appended to the geocoder query in LoadLocation.
@@ -419,7 +425,7 @@ Public Partial Class frmAddRoute
             Dim dr As DialogResult = od.ShowDialog()
 
             If dr = Windows.Forms.DialogResult.OK Then
-                If Path.GetExtension(od.FileName) = ".gpx" Then
+                If Path.GetExtension(od.FileName).ToLower() = ".gpx" Then
                     Dim fil2 As String = od.FileName
                     ' Overwrite is True, so an existing file with the chosen name is replaced by
                     ' the route's GPX.

@@ -105,9 +105,9 @@ Public Class MapTests
     <Fact>
     Public Sub ManualRouteClickedOnTheMapFillsTheRowAndReadsBack()
         Dim dir As String = Directory.CreateDirectory(Path.Combine(Path.GetTempPath(), Guid.NewGuid().ToString("N"))).FullName
-        Dim map As String = Path.Combine(dir, "paris.pbf")
+        Dim map As String = Path.Combine(dir, "PARIS.PBF")
         File.WriteAllText(map, "")
-        File.WriteAllText(Path.Combine(dir, "paris.ini"), "[General]" & vbLf & "Country=France" & vbLf & "MiddleMapLat=48.8566" & vbLf & "MiddleMapLon=2.3522" & vbLf)
+        File.WriteAllText(Path.Combine(dir, "PARIS.ini"), "[General]" & vbLf & "Country=France" & vbLf & "MiddleMapLat=48.8566" & vbLf & "MiddleMapLon=2.3522" & vbLf)
         ' The map chosen last, as "..." keeps it.
         Dim config As New IniFile(Application.StartupPath & "\config.ini")
         config.WriteValue("GroundMap", "LastMap", map)
@@ -116,7 +116,29 @@ Public Class MapTests
         route.Show()
         Assert.Equal("France", PlannerData.Region)
         Dim rows As ListView = CType(GetField(route, "listViewItinerary"), ListView)
-        rows.Items.Clear()
+        Dim mapBox As TextBox = CType(GetField(route, "textBox6"), TextBox)
+        Dim seen As New List(Of String)
+        Using AnswerDialogs("OK", seen)
+            ' An .osm map that does not convert is not taken; one with an upper-case extension is
+            ' converted.
+            File.WriteAllText(Path.Combine(dir, "bad.osm"), "not a map")
+            File.WriteAllText(Path.Combine(dir, "ROUTE.OSM"), "<osm version='0.6'><node id='1' lat='48.8566' lon='2.3522' version='1'/></osm>")
+            File.Copy(Path.Combine(dir, "PARIS.ini"), Path.Combine(dir, "ROUTE.ini"))
+            Using AnswerFileDialog(Path.Combine(dir, "bad.osm"))
+                CallPrivate(route, "buttonSelectFile_Click", Nothing, EventArgs.Empty)
+            End Using
+            Assert.Equal(map, mapBox.Text)
+            Using AnswerFileDialog(Path.Combine(dir, "ROUTE.OSM"))
+                CallPrivate(route, "buttonSelectFile_Click", Nothing, EventArgs.Empty)
+            End Using
+            Assert.Equal(Path.Combine(dir, "ROUTE.pbf"), mapBox.Text.Replace("\", "/"))
+            Assert.True(New FileInfo(mapBox.Text).Length > 0)
+            ' Create with no row, after Remove, asks for a start point.
+            CallPrivate(route, "btnItiDelete_Click", Nothing, EventArgs.Empty)
+            CallPrivate(route, "btnItiCreate_Click", Nothing, EventArgs.Empty)
+        End Using
+        Assert.Equal({": Error during conversion in pbf file", "Warning: You must select a start point before to load map"}, seen)
+        Assert.False(CType(GetField(route, "btnSaveRoute"), Button).Enabled)
         rows.Items.Add(New ListViewItem({"48.8566", "2.3522"}))
         CallPrivate(route, "btnItiCreate_Click", Nothing, EventArgs.Empty)
 
