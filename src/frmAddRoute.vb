@@ -158,17 +158,16 @@ Public Partial Class frmAddRoute
         If PlannerData.RouteStart <> Nothing And PlannerData.RouteEnd <> Nothing And Not PlannerData.Latitudes Is Nothing And PlannerData.LoadStatus = "Ended" Then
             listViewItinerary.Items.Clear()
 
-            ' If nbNode is 0, the track's point count is used instead.
+            ' If nbNode is 0, it is taken from the track's point count.
             If PlannerData.WaypointCount = 0 Then
-                PlannerData.WaypointCount = PlannerData.Latitudes.Length
+                PlannerData.WaypointCount = PlannerData.Latitudes.Length - 1
             End If
 
             Dim sourceIti As ListViewItem = New ListViewItem(PlannerData.RouteStart.Latitude.ToString, 0)
             sourceIti.SubItems.Add(PlannerData.RouteStart.Longitude.ToString)
             sourceIti.SubItems.Add(PlannerData.RouteEnd.Latitude.ToString)
             sourceIti.SubItems.Add(PlannerData.RouteEnd.Longitude.ToString)
-            ' The count shown is nbNode + 1. For example, with nbNode 0 and 50 track points the
-            ' column shows 51.
+            ' The count shown is nbNode + 1, the number of track points.
             sourceIti.SubItems.Add((PlannerData.WaypointCount + 1).ToString)
             listViewItinerary.Items.Add(sourceIti)
             toolStripLabel1.Text = ""
@@ -285,7 +284,7 @@ Public Partial Class frmAddRoute
         Try
             listViewLocation.Items.Clear()
             ' The map's region is appended after a comma to narrow the search to that country.
-            Dim Url As String = "http://maps.google.com/maps/api/geocode/xml?address=" & Me.txtLocation.Text & "," & PlannerData.Region & "&sensor=false"
+            Dim Url As String = "http://maps.google.com/maps/api/geocode/xml?address=" & WebUtility.UrlEncode(Me.txtLocation.Text) & "," & PlannerData.Region & "&sensor=false"
 
             Dim Req As WebRequest = WebRequest.Create(Url)
             'Read the response
@@ -317,6 +316,8 @@ Public Partial Class frmAddRoute
                             Dim Lvitem As New ListViewItem(Result)
                             'Add the new Item to ListView
                             Me.listViewLocation.Items.Add(Lvitem)
+                            ' Only the first match, the best one, becomes the start point.
+                            If Me.listViewLocation.Items.Count > 1 Then Continue For
                             'add also to listItineray
                             listViewItinerary.Items.Clear()
                             Dim sourceIti As ListViewItem = New ListViewItem(loc("lat").ToString(), 0)
