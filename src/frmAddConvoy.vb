@@ -119,7 +119,8 @@ Public Class frmAddConvoy
 
             Call PlannerData.LoadFile(OpenFileDialog1.FileName)
 
-            txtRoute.Text = OpenFileDialog1.FileName
+            ' A route refused for having no track point leaves no route chosen.
+            txtRoute.Text = If(PlannerData.Latitudes Is Nothing, "", OpenFileDialog1.FileName)
             txtConvoyRoute.Text = ""
 
         End If

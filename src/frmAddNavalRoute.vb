@@ -93,6 +93,7 @@ Partial Public Class frmAddNavalRoute
 
       PlannerData.ResetWaypoints()
       PlannerData.ReadGpx(openFileDialog1.FileName, "")
+      If PlannerData.Latitudes Is Nothing Then Return
 
       ' Last index, not count, so the loop below runs 0 To waypointCount inclusive. Assumes the
       ' loaded route has at least one point.

@@ -137,6 +137,7 @@ Public Partial Class frmAddRoute
             PlannerData.ResetWaypoints()
             If Path.GetExtension(OfdItinerary.FileName).ToLower() = ".gpx" Then
                 PlannerData.ReadGpx(OfdItinerary.FileName, "")
+                If PlannerData.Latitudes Is Nothing Then Return
                 ' The start and end points are the first and last track points. For example, a
                 ' 120-point track gives an nbEle of 119.
                 Dim nbEle As Integer = PlannerData.Latitudes.Length - 1

@@ -199,8 +199,13 @@ Friend Class PlannerData
 
         Next
 
-        ' Drops the trailing ";". If the GPX has no trkpt elements the builder is empty, and
-        ' Remove(-1, 1) throws ArgumentOutOfRangeException.
+        ' A GPX with no track point holds no route: it is refused, and the route is left as it was.
+        If latList.Length = 0 Then
+            MessageBox.Show("No track point found in " & gpxPath, "Error", MessageBoxButtons.OK, MessageBoxIcon.Error)
+            Return result.ToString()
+        End If
+
+        ' Drops the trailing ";".
         latList.Remove(latList.Length - 1, 1)
         lonList.Remove(lonList.Length - 1, 1)
 

@@ -59,6 +59,14 @@ Public Class MapTests
         Dim saved As String = PlannerDataTests.WriteGpx({43.0, 6.0}, {43.05, 6.1}, {43.1, 6.2})
         Dim naval As New frmAddNavalRoute()
         naval.Show()
+        ' A GPX with no track point of its own version (here GPX 1.0) is refused with a message.
+        Dim noTrack As String = Path.Combine(Path.GetTempPath(), Guid.NewGuid().ToString("N") & ".gpx")
+        File.WriteAllText(noTrack, "<?xml version=""1.0""?><gpx version=""1.0"" xmlns=""http://www.topografix.com/GPX/1/0""><trk><trkseg><trkpt lat=""43"" lon=""6"" /></trkseg></trk></gpx>")
+        Dim seen As New List(Of String)
+        Using boxes As IDisposable = AnswerDialogs("OK", seen), dialog As IDisposable = AnswerFileDialog(noTrack)
+            CallPrivate(naval, "btnImpRoute_Click", Nothing, EventArgs.Empty)
+        End Using
+        Assert.Single(seen)
         Using AnswerFileDialog(saved)
             CallPrivate(naval, "btnImpRoute_Click", Nothing, EventArgs.Empty)
         End Using
