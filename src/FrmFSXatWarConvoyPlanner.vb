@@ -342,8 +342,8 @@ Partial Public Class FrmFSXatWarConvoyPlanner
             Next
         Next
         Dim y As New List(Of Integer)
-        ' NGtWC is filled exactly as SaveColumn fills it before YbnMr is called. Each returned
-        ' value is shown in its own box.
+        ' ModelNames is filled exactly as SaveColumn fills it before ShuffledVehicleOrder is called.
+        ' Each returned value is shown in its own box.
         y = PlannerData.ShuffledVehicleOrder()
         If y IsNot Nothing Then
             For Each ll In y

@@ -138,8 +138,8 @@ Public Class FrmSelectRoad
 
                 If radioBtnAuto.Checked = True Then
 
-                    ' The first resolved point is the start (green, NewGpsPosition). Every later
-                    ' click is an end point (red) that overwrites EndGpsPosition, so the last
+                    ' The first resolved point is the start (green, RouteStart). Every later
+                    ' click is an end point (red) that overwrites RouteEnd, so the last
                     ' click is the end.
                     If points.Count = 0 Then
 

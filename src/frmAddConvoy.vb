@@ -184,7 +184,7 @@ Public Class frmAddConvoy
                         PlannerData.SelectedFileName = Path.GetFileNameWithoutExtension(Path.GetFileNameWithoutExtension(txtConvoyRoute.Text))
 
                         If PlannerData.VehicleType = "BoatVehicle" Then
-                            ' Names are added to LwCZm only for boat formations.
+                            ' Names are added to FormationNames only for boat formations.
                             PlannerData.FormationNames.Add(PlannerData.SelectedFileName)
                         End If
 
@@ -512,8 +512,8 @@ Public Class frmAddConvoy
                 convoyFiles.Add(missionsPath & fields(0) & ".oob.xml")
             End If
         Next
-        ' PrfXu counts only the non-empty lines of Start_Hours.txt, matching the entries added to
-        ' sZibu.
+        ' MissionConvoyCount counts only the non-empty lines of Start_Hours.txt, matching the
+        ' entries added to MissionConvoys.
         PlannerData.MissionConvoyCount = convoyFiles.Count
         PlannerData.MissionConvoys = New ArrayList
         For Each col As String In convoyFiles
@@ -527,7 +527,7 @@ Public Class frmAddConvoy
 
         ZipFile.ExtractToDirectory(archive, destination)
         ' ExtractMission keeps running after this Close and goes on to read Start_Hours.txt and
-        ' fill rxKwJ.
+        ' fill PlannerData.
         Me.Close()
 
     End Sub

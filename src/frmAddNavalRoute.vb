@@ -138,7 +138,7 @@ Partial Public Class frmAddNavalRoute
 
 
   Private Sub timer1_Tick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles timer1.Tick
-    ' Acts once RouteStatus reports "Ended". It then clears the status and stops itself, so the
+    ' Acts once LoadStatus reports "Ended". It then clears the status and stops itself, so the
     ' list is rebuilt only once per finished route.
     If PlannerData.RouteStart <> Nothing And PlannerData.RouteEnd <> Nothing And PlannerData.Latitudes IsNot Nothing And PlannerData.LoadStatus = "Ended" Then
       listViewEx2.Items.Clear()

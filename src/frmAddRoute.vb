@@ -85,8 +85,8 @@ Public Partial Class frmAddRoute
                 Me.Cursor = Cursors.WaitCursor
 
                 PlannerData.CntrIntercntry = str
-                ' Clearing Second means the timer cannot fill the row from an earlier route's end
-                ' point. The Tick waits until Second is set again.
+                ' Clearing RouteEnd means the timer cannot fill the row from an earlier route's
+                ' end point. The Tick waits until RouteEnd is set again.
                 PlannerData.RouteEnd = Nothing
                 Me.toolStripLabel1.Text = "Opening map. Please wait..."
                 Me.Refresh()
@@ -154,12 +154,12 @@ Public Partial Class frmAddRoute
 
 #Region "timer "
     Private Sub timer1_Tick(ByVal sender As Object, ByVal e As EventArgs)
-        ' Every condition must hold at once. Status is then reset and the timer stops, so the row
-        ' is built once per finished route.
+        ' Every condition must hold at once. LoadStatus is then reset and the timer stops, so the
+        ' row is built once per finished route.
         If PlannerData.RouteStart <> Nothing And PlannerData.RouteEnd <> Nothing And Not PlannerData.Latitudes Is Nothing And PlannerData.LoadStatus = "Ended" Then
             listViewItinerary.Items.Clear()
 
-            ' If nbNode is 0, it is taken from the track's point count.
+            ' If WaypointCount is 0, it is taken from the track's point count.
             If PlannerData.WaypointCount = 0 Then
                 PlannerData.WaypointCount = PlannerData.Latitudes.Length - 1
             End If
@@ -168,7 +168,7 @@ Public Partial Class frmAddRoute
             sourceIti.SubItems.Add(PlannerData.RouteStart.Longitude.ToString)
             sourceIti.SubItems.Add(PlannerData.RouteEnd.Latitude.ToString)
             sourceIti.SubItems.Add(PlannerData.RouteEnd.Longitude.ToString)
-            ' The count shown is nbNode + 1, the number of track points.
+            ' The count shown is WaypointCount + 1, the number of track points.
             sourceIti.SubItems.Add((PlannerData.WaypointCount + 1).ToString)
             listViewItinerary.Items.Add(sourceIti)
             toolStripLabel1.Text = ""
@@ -413,7 +413,7 @@ Public Partial Class frmAddRoute
     End Sub
 
     Private Sub btnSaveRoute_Click(ByVal sender As Object, ByVal e As EventArgs)
-        ' A route must have at least two points, which means nbNode must be 1 or more.
+        ' A route must have at least two points, which means WaypointCount must be 1 or more.
         If PlannerData.WaypointCount + 1 >= 2 Then
 
             Dim od As New SaveFileDialog()
