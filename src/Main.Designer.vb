@@ -89,7 +89,7 @@ Partial Class Main
         Me.btnAddConvoy.Text = "Add Convoy in "
         Me.btnAddConvoy.UseVisualStyleBackColor = True
         Me.btnAddConvoy.Visible = False
-        AddHandler Me.btnAddConvoy.Click, AddressOf Me.btnDlyConvoy_Click
+        AddHandler Me.btnAddConvoy.Click, AddressOf Me.btnAddConvoy_Click
         '
         'btnCreateRoute
         '

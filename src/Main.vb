@@ -1,8 +1,8 @@
 Public Class Main
-    Dim MaxFSX As Integer
+    Dim MainFSXHandle As Integer
     Dim clickDown As Boolean
     Dim mouseorginalPosition As Point
-    Dim isforthewar As Boolean
+    Dim isUpdating As Boolean
     Private pbx_bg As Bitmap
     Dim PlayerFSXHandle As IntPtr = IntPtr.Zero
     Private _FrmFSXatWarMonitoring As New FrmFSXatWarMonitoring
@@ -14,11 +14,11 @@ Public Class Main
             System.IO.Directory.CreateDirectory(Application.StartupPath & "\Files\Download\Archive")
         End If
 
-        Dim txts As String() = System.IO.Directory.GetFiles(Application.StartupPath & "\Files\Download")
-        For Each elem In txts
-            Dim aaa As String = System.IO.Path.GetFileName(elem)
-            Dim bbb As String = System.IO.Path.Combine(Application.StartupPath & "\Files\Download\Archive", aaa)
-            System.IO.File.Copy(elem, bbb, True)
+        Dim downloads As String() = System.IO.Directory.GetFiles(Application.StartupPath & "\Files\Download")
+        For Each elem In downloads
+            Dim fileName As String = System.IO.Path.GetFileName(elem)
+            Dim archivedFile As String = System.IO.Path.Combine(Application.StartupPath & "\Files\Download\Archive", fileName)
+            System.IO.File.Copy(elem, archivedFile, True)
             System.IO.File.Delete(elem)
         Next
         If System.IO.File.Exists(Application.StartupPath & "\Files\Download\positions.txt") Then
@@ -103,9 +103,9 @@ Public Class Main
 
         If (ccpconfig.GetValue("Mode", "AskAgain").ToString() <> "false") Then
             Me.Hide()
-            Dim _Splash As New frmMode
-            _Splash.ShowDialog()
-            _Splash = Nothing
+            Dim modeDialog As New frmMode
+            modeDialog.ShowDialog()
+            modeDialog = Nothing
             Me.Show()
         Else
             PlannerData.PlayMode = ccpconfig.GetValue("Mode", "Current").ToString()
@@ -121,15 +121,15 @@ Public Class Main
         If Not args Is Nothing Then
             If args.IsUpdateAvailable Then
                 Dim dr As DialogResult
-                Dim msg As New Form With {.TopMost = True}
-                Using msg
-                    dr = MessageBox.Show(msg, String.Format("There is new version {0} avilable. You are using version {1}. Do you want to update the application now?", args.CurrentVersion, args.InstalledVersion), "Update Available", MessageBoxButtons.YesNo, MessageBoxIcon.Information)
+                Dim topForm As New Form With {.TopMost = True}
+                Using topForm
+                    dr = MessageBox.Show(topForm, String.Format("There is new version {0} avilable. You are using version {1}. Do you want to update the application now?", args.CurrentVersion, args.InstalledVersion), "Update Available", MessageBoxButtons.YesNo, MessageBoxIcon.Information)
                     If dr.Equals(DialogResult.Yes) Then
-                        isforthewar = True
+                        isUpdating = True
                         Try
                             AutoUpdate.AutoUpdate.DownloadUpdate()
                         Catch ex As Exception
-                            isforthewar = False
+                            isUpdating = False
                             MessageBox.Show(ex.Message, ex.GetType().ToString(), MessageBoxButtons.OK, MessageBoxIcon.Error)
                         End Try
                     End If
@@ -152,8 +152,8 @@ Public Class Main
             Me.Height = CInt(643 * CurrentAutoScaleDimensions.Height / 13)
             HideChilds()
             richTextBox1.Visible = False
-            EnableBtnDlyConvoy(True)
-            EnableNowFright(False)
+            EnableConvoyButtons(True)
+            EnableNavalButtons(False)
         End If
         PlannerData.VehicleType = "GroundVehicle"
     End Sub
@@ -166,8 +166,8 @@ Public Class Main
             Me.Height = CInt(643 * CurrentAutoScaleDimensions.Height / 13)
             HideChilds()
             richTextBox1.Visible = False
-            EnableNowFright(True)
-            EnableBtnDlyConvoy(False)
+            EnableNavalButtons(True)
+            EnableConvoyButtons(False)
         End If
 
         PlannerData.VehicleType = "BoatVehicle"
@@ -181,8 +181,8 @@ Public Class Main
         txtnotimplemented.Visible = False
         Me.Height = CInt(716 * CurrentAutoScaleDimensions.Height / 13)
         richTextBox1.Visible = False
-        EnableBtnDlyConvoy(False)
-        EnableNowFright(False)
+        EnableConvoyButtons(False)
+        EnableNavalButtons(False)
         If (Not _OkMonitor) Then
             _FrmFSXatWarMonitoring.MdiParent = Me
             _FrmFSXatWarMonitoring.Show()
@@ -200,12 +200,12 @@ Public Class Main
             txtnotimplemented.Visible = False
             Me.Height = CInt(642 * CurrentAutoScaleDimensions.Height / 13)
             HideChilds()
-            Dim pinvoke As Integer = CInt(richTextBox1.Handle)
-            Dim exStyle As Integer = WindowApi.GetWindowLong(pinvoke, -20)
-            WindowApi.SetWindowLong(pinvoke, -20, exStyle Or 32)
+            Dim boxHandle As Integer = CInt(richTextBox1.Handle)
+            Dim exStyle As Integer = WindowApi.GetWindowLong(boxHandle, WindowApi.GWL_EXSTYLE)
+            WindowApi.SetWindowLong(boxHandle, WindowApi.GWL_EXSTYLE, exStyle Or 32)
             richTextBox1.Visible = True
-            EnableNowFright(False)
-            EnableBtnDlyConvoy(False)
+            EnableNavalButtons(False)
+            EnableConvoyButtons(False)
             richTextBox1.SelectAll()
             richTextBox1.SelectionAlignment = HorizontalAlignment.Center
 
@@ -230,7 +230,7 @@ Public Class Main
         frm.Show()
     End Sub
 
-    Private Sub btnDlyConvoy_Click(sender As Object, e As EventArgs)
+    Private Sub btnAddConvoy_Click(sender As Object, e As EventArgs)
         Me.BackgroundImage = Nothing
         PlannerData.VehicleType = "GroundVehicle"
         HideChilds()
@@ -254,14 +254,14 @@ Public Class Main
         Next
     End Sub
 
-    Private Sub EnableBtnDlyConvoy(ByVal enable As Boolean)
+    Private Sub EnableConvoyButtons(ByVal enable As Boolean)
         btnAddConvoy.Visible = enable
         btnCreateConvoy.Visible = enable
         btnCreateRoute.Visible = enable
 
     End Sub
 
-    Private Sub EnableNowFright(ByVal enable As Boolean)
+    Private Sub EnableNavalButtons(ByVal enable As Boolean)
         btnNavalTask.Location = New Point(btnCreateConvoy.Location.X, btnCreateConvoy.Location.Y)
         btnPath.Location = New Point(btnNavalTask.Location.X, btnNavalTask.Location.Y + 107)
         btnAddFormation.Location = New Point(btnNavalTask.Location.X, btnNavalTask.Location.Y + 107 * 2)
@@ -271,7 +271,7 @@ Public Class Main
         btnAddFormation.Visible = enable
         btnNavalTask.Visible = enable
     End Sub
-    Private Sub HideChildsN()
+    Private Sub CloseChilds()
         For Each mdichild In Me.MdiChildren
             mdichild.Close()
         Next
@@ -290,14 +290,14 @@ Public Class Main
 
     Private Sub Main_FormClosing(sender As Object, e As FormClosingEventArgs)
 
-        If Not isforthewar Then
+        If Not isUpdating Then
             If MessageBox.Show("Are you sure you want to quit ?", "Confirm", MessageBoxButtons.YesNo, MessageBoxIcon.Question) = Windows.Forms.DialogResult.No Then
                 e.Cancel = True
             Else
                 If _FrmFSXatWarMonitoring IsNot Nothing Then
                     _FrmFSXatWarMonitoring.CloseMonitoring()
                 End If
-                HideChildsN()
+                CloseChilds()
                 Array.ForEach(System.IO.Directory.GetFiles(Application.StartupPath & "\tmp\"), AddressOf System.IO.File.Delete)
             End If
         End If
@@ -414,13 +414,13 @@ Public Class Main
         If (PlannerData.IsSimRunning) Then
             Me.Refresh()
             If (PlannerData.SimClientFoundSmall = "FSX") Then
-                MaxFSX = WindowApi.FindWindow(Nothing, "Microsoft Flight Simulator X")
+                MainFSXHandle = WindowApi.FindWindow(Nothing, "Microsoft Flight Simulator X")
             Else
-                MaxFSX = WindowApi.FindWindow(Nothing, "Lockheed Martin® Prepar3D® v2")
+                MainFSXHandle = WindowApi.FindWindow(Nothing, "Lockheed Martin® Prepar3D® v2")
             End If
 
-            If (MaxFSX <> 0) Then
-                PlayerFSXHandle = WindowApi.FindWindowEx(New IntPtr(MaxFSX), IntPtr.Zero, "FS98CHILD", "Cockpit virtuel - Vue 00")
+            If (MainFSXHandle <> 0) Then
+                PlayerFSXHandle = WindowApi.FindWindowEx(New IntPtr(MainFSXHandle), IntPtr.Zero, "FS98CHILD", "Cockpit virtuel - Vue 00")
                 If (PlayerFSXHandle <> IntPtr.Zero) Then
                     tmrWaitFSXTitleExist.Enabled = False
                 End If
