@@ -277,8 +277,8 @@ Partial Class frmAddRoute
         Me.Name = "frmAddRoute"
         Me.StartPosition = System.Windows.Forms.FormStartPosition.Manual
         Me.Text = "Create New Route"
-        AddHandler Me.FormClosing, AddressOf Me.frmSource_FormClosing
-        AddHandler Me.FormClosed, AddressOf Me.frmSource_FormClosed
+        AddHandler Me.FormClosing, AddressOf Me.frmAddRoute_FormClosing
+        AddHandler Me.FormClosed, AddressOf Me.frmAddRoute_FormClosed
         AddHandler Me.Load, AddressOf Me.frmAddRoute_Load
         Me.toolStrip1.ResumeLayout(False)
         Me.toolStrip1.PerformLayout()

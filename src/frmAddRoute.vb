@@ -12,7 +12,7 @@ Public Partial Class frmAddRoute
     Private str As String = ""
     Private ini As New StringBuilder()
     Private strGPX As New StringBuilder
-    Dim baby As New IniFile(Application.StartupPath & "\config.ini")
+    Dim config As New IniFile(Application.StartupPath & "\config.ini")
 
     Public Sub New()
         System.Threading.Thread.CurrentThread.CurrentCulture = New System.Globalization.CultureInfo("en-US")
@@ -54,7 +54,7 @@ Public Partial Class frmAddRoute
         Me.listViewLocation.Columns.Add("Longitude", 90)
 
         btnSaveRoute.Enabled = False
-        textBox6.Text = baby.GetValue("GroundMap", "LastMap").ToString
+        textBox6.Text = config.GetValue("GroundMap", "LastMap").ToString
 
     End Sub
 #End Region
@@ -139,11 +139,11 @@ Public Partial Class frmAddRoute
                 PlannerData.ReadGpx(OfdItinerary.FileName, "")
                 If PlannerData.Latitudes Is Nothing Then Return
                 ' The start and end points are the first and last track points. For example, a
-                ' 120-point track gives an nbEle of 119.
-                Dim nbEle As Integer = PlannerData.Latitudes.Length - 1
+                ' 120-point track gives a lastIndex of 119.
+                Dim lastIndex As Integer = PlannerData.Latitudes.Length - 1
 
                 PlannerData.RouteStart = New OsmSharp.Math.Geo.GeoCoordinate(PlannerData.Latitudes(0), PlannerData.Longitudes(0))
-                PlannerData.RouteEnd = New OsmSharp.Math.Geo.GeoCoordinate(PlannerData.Latitudes(nbEle), PlannerData.Longitudes(nbEle))
+                PlannerData.RouteEnd = New OsmSharp.Math.Geo.GeoCoordinate(PlannerData.Latitudes(lastIndex), PlannerData.Longitudes(lastIndex))
                 timer1.Enabled = True
                 PlannerData.WaypointFile = OfdItinerary.FileName
             End If
@@ -199,7 +199,7 @@ Public Partial Class frmAddRoute
                 textBox6.Text = OfdItinerary.FileName
                 PlannerData.MapPath = OfdItinerary.FileName
                 ' The path is remembered under GroundMap/LastMap and read back in Load.
-                baby.WriteValue("GroundMap", "LastMap", textBox6.Text)
+                config.WriteValue("GroundMap", "LastMap", textBox6.Text)
             End If
         End If
     End Sub
@@ -210,7 +210,7 @@ Public Partial Class frmAddRoute
         '    //Get extension
         Dim extension As String = Path.GetExtension(pathOsm)
         '  
-        Dim reptOsm As String = Path.GetDirectoryName(pathOsm)
+        Dim osmFolder As String = Path.GetDirectoryName(pathOsm)
 
         toolStripLabel1.Text = "Convert OSM to PBF..."
         Me.Refresh()
@@ -226,26 +226,26 @@ Public Partial Class frmAddRoute
         File.WriteAllText(Application.StartupPath + "\tempo.osm", text)
         ' Start the child process.
         Dim p As New ProcessStartInfo("cmd.exe")
-        Dim injectProcess As Process
+        Dim convertProcess As Process
 
         'Convert the map in pbf with osmcovert
-        Dim ls As String = "/c osmconvert.exe tempo.osm --out-pbf >" + """" & reptOsm & "\" + FileName + ".pbf" + """"
+        Dim arguments As String = "/c osmconvert.exe tempo.osm --out-pbf >" + """" & osmFolder & "\" + FileName + ".pbf" + """"
         ' cmd redirects the output into a .pbf beside the source with the same base name. For
         ' example, C:\maps\paris.osm becomes C:\maps\paris.pbf. The quotes keep a folder path with
         ' spaces intact.
-        p.Arguments = ls
+        p.Arguments = arguments
         p.WorkingDirectory = Application.StartupPath
         p.WindowStyle = ProcessWindowStyle.Hidden
         p.CreateNoWindow = True
 
-        injectProcess = Process.Start(p)
+        convertProcess = Process.Start(p)
 
         Try
-            injectProcess.WaitForExit()
-            Dim injectionExitCode As Integer = injectProcess.ExitCode
+            convertProcess.WaitForExit()
+            Dim exitCode As Integer = convertProcess.ExitCode
 
             ' A nonzero exit code shows a message, and the .pbf path is not stored.
-            If injectionExitCode <> 0 Then
+            If exitCode <> 0 Then
                 File.Delete(Application.StartupPath & "\tempo.osm")
                 toolStripLabel1.Text = ""
                 MessageBox.Show("Error during conversion in pbf file")
@@ -253,8 +253,8 @@ Public Partial Class frmAddRoute
             End If
 
         Finally
-            If injectProcess IsNot Nothing Then
-                DirectCast(injectProcess, IDisposable).Dispose()
+            If convertProcess IsNot Nothing Then
+                convertProcess.Dispose()
             End If
         End Try
 
@@ -265,9 +265,9 @@ Public Partial Class frmAddRoute
 
         ' Setting Text raises textBox6_TextChanged, which loads the region and the map centre from
         ' the .ini beside the map.
-        textBox6.Text = reptOsm & "\" & FileName & ".pbf"
+        textBox6.Text = osmFolder & "\" & FileName & ".pbf"
         PlannerData.MapPath = textBox6.Text
-        baby.WriteValue("GroundMap", "LastMap", textBox6.Text)
+        config.WriteValue("GroundMap", "LastMap", textBox6.Text)
 
     End Sub
 
@@ -289,7 +289,7 @@ Public Partial Class frmAddRoute
 
             Dim Req As WebRequest = WebRequest.Create(Url)
             'Read the response
-            Using Resp As WebResponse = CType(Req.GetResponse(), HttpWebResponse)
+            Using Resp As WebResponse = Req.GetResponse()
 
                 Using sr As New StreamReader(Resp.GetResponseStream(), System.Text.Encoding.UTF8)
 
@@ -407,7 +407,7 @@ Public Partial Class frmAddRoute
 #End Region
 
 #Region "button option bottom "
-    Private Sub frmSource_FormClosed(ByVal sender As Object, ByVal e As FormClosedEventArgs)
+    Private Sub frmAddRoute_FormClosed(ByVal sender As Object, ByVal e As FormClosedEventArgs)
         Me.Dispose(True)
         Main.RestoreMainForm()
     End Sub
@@ -416,22 +416,21 @@ Public Partial Class frmAddRoute
         ' A route must have at least two points, which means WaypointCount must be 1 or more.
         If PlannerData.WaypointCount + 1 >= 2 Then
 
-            Dim od As New SaveFileDialog()
-            od.InitialDirectory = Application.StartupPath & "\Routes\Ground"
+            Dim sfd As New SaveFileDialog()
+            sfd.InitialDirectory = Application.StartupPath & "\Routes\Ground"
 
-            od.FileName = ""
+            sfd.FileName = ""
 
-            od.Filter = "gpx files (*.gpx)|*.gpx"
+            sfd.Filter = "gpx files (*.gpx)|*.gpx"
 
 
-            Dim dr As DialogResult = od.ShowDialog()
+            Dim dr As DialogResult = sfd.ShowDialog()
 
             If dr = Windows.Forms.DialogResult.OK Then
-                If Path.GetExtension(od.FileName).ToLower() = ".gpx" Then
-                    Dim fil2 As String = od.FileName
+                If Path.GetExtension(sfd.FileName).ToLower() = ".gpx" Then
                     ' Overwrite is True, so an existing file with the chosen name is replaced by
                     ' the route's GPX.
-                    File.Copy(PlannerData.WaypointFile, fil2, True)
+                    File.Copy(PlannerData.WaypointFile, sfd.FileName, True)
                 End If
                 ' Disabling Save before Close stops FormClosing from asking for confirmation.
                 btnSaveRoute.Enabled = False
@@ -445,7 +444,7 @@ Public Partial Class frmAddRoute
         End If
     End Sub
 
-    Private Sub frmSource_FormClosing(ByVal sender As Object, ByVal e As FormClosingEventArgs)
+    Private Sub frmAddRoute_FormClosing(ByVal sender As Object, ByVal e As FormClosingEventArgs)
         ' Save being enabled serves as the unsaved flag. Create and Import set it, while Remove
         ' and Save clear it.
         If btnSaveRoute.Enabled Then
