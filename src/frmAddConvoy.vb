@@ -353,7 +353,7 @@ Public Class frmAddConvoy
     End Sub
 
 
-    Private Sub AfficheData()
+    Private Sub ShowServerMissions()
 
         listBox1.Items.Clear()
         Me.Refresh()
@@ -383,7 +383,7 @@ Public Class frmAddConvoy
 
     Private Sub Button1_Click_1(sender As Object, e As EventArgs)
 
-        AfficheData()
+        ShowServerMissions()
 
     End Sub
 
@@ -406,9 +406,9 @@ Public Class frmAddConvoy
             Exit Sub
         End If
 
-        ' AfficheData runs synchronously on the UI thread, so connected is already settled when
-        ' Timer2 starts.
-        AfficheData()
+        ' ShowServerMissions runs synchronously on the UI thread, so connected is already settled
+        ' when Timer2 starts.
+        ShowServerMissions()
         connectAttempts = 0
         Timer2.Enabled = True
 
@@ -447,14 +447,13 @@ Public Class frmAddConvoy
                 Exit Sub
             End If
             Dim myWebClient As New WebClient
-            Dim FilePath As String = Nothing
-            FilePath = downloadUrl + zipName
+            Dim zipUrl As String = downloadUrl + zipName
 
             If Not (IO.Directory.Exists(missionsPath)) Then
                 IO.Directory.CreateDirectory(missionsPath)
             End If
             Try
-                myWebClient.DownloadFile(FilePath, missionsPath + zipName)
+                myWebClient.DownloadFile(zipUrl, missionsPath + zipName)
             Catch ex As WebException
                 MessageBox.Show(ex.Message)
                 Exit Sub
@@ -485,7 +484,7 @@ Public Class frmAddConvoy
 
     Private Sub ExtractMission(ByVal archiveName As String)
         'DECOMPRESSION
-        Dim convoyFiles As New ArrayList, startLines() As String, fields() As String, currentLine As String
+        Dim convoyFiles As New ArrayList, startLines() As String, fields() As String
         Dim entry As String
 
         ' ZipFile.ExtractToDirectory throws IOException when a file it would write already exists,
@@ -507,8 +506,7 @@ Public Class frmAddConvoy
         startLines = File.ReadAllLines(Application.StartupPath & "\Missions\Start_Hours.txt")
         For Each entry In startLines
             If entry <> "" Then
-                currentLine = entry
-                fields = currentLine.Split(";"c)
+                fields = entry.Split(";"c)
                 convoyFiles.Add(missionsPath & fields(0) & ".oob.xml")
             End If
         Next
