@@ -83,10 +83,10 @@ Partial Public Class frmAddNavalRoute
     openFileDialog1.FileName = ""
     openFileDialog1.InitialDirectory = Application.StartupPath + "\Routes\Boat"
     openFileDialog1.Filter = "GPX files (*.gpx)|*.gpx"
-    Dim Ret As System.Windows.Forms.DialogResult = openFileDialog1.ShowDialog()
+    Dim result As System.Windows.Forms.DialogResult = openFileDialog1.ShowDialog()
 
 
-    If Ret = System.Windows.Forms.DialogResult.OK Then
+    If result = System.Windows.Forms.DialogResult.OK Then
 
       listViewEx2.Items.Clear()
       overlay.Markers.Clear()
@@ -114,9 +114,9 @@ Partial Public Class frmAddNavalRoute
       latitudes.Clear()
       longitudes.Clear()
 
-      Dim B As PointLatLng
+      Dim markerPosition As PointLatLng
       For pointIndex As Integer = 0 To waypointCount Step 1
-        B = New PointLatLng(PlannerData.Latitudes(pointIndex), PlannerData.Longitudes(pointIndex))
+        markerPosition = New PointLatLng(PlannerData.Latitudes(pointIndex), PlannerData.Longitudes(pointIndex))
         latitudes.Append(PlannerData.Latitudes(pointIndex).ToString() & ";")
         longitudes.Append(PlannerData.Longitudes(pointIndex).ToString() & ";")
         ' First point green, last red, others blue. A one-point route (waypointCount 0) takes the
@@ -128,8 +128,8 @@ Partial Public Class frmAddNavalRoute
         Else
           markerType = GMarkerGoogleType.blue_dot
         End If
-        Dim B1 As GMarkerGoogle = New GMarkerGoogle(B, markerType)
-        overlay.Markers.Add(B1)
+        Dim marker As GMarkerGoogle = New GMarkerGoogle(markerPosition, markerType)
+        overlay.Markers.Add(marker)
       Next
       ' A click after the import continues from the path's last point.
       lastPoint = New GeoCoordinate(PlannerData.Latitudes(waypointCount), PlannerData.Longitudes(waypointCount))
@@ -166,12 +166,12 @@ Partial Public Class frmAddNavalRoute
     ' Reached with at least two clicked points, or after an import where this holds the last array
     ' index.
     If waypointCount >= 2 Then ' Boat route started at 2 waypoints
-      Dim SavFD As New SaveFileDialog
-      SavFD.InitialDirectory = Application.StartupPath + "\Routes\Boat"
-      SavFD.FileName = ""
-      SavFD.Filter = "gpx files (*.gpx)|*.gpx"
-      If SavFD.ShowDialog() = System.Windows.Forms.DialogResult.OK Then
-        SaveGpx(SavFD.FileName)
+      Dim sfd As New SaveFileDialog
+      sfd.InitialDirectory = Application.StartupPath + "\Routes\Boat"
+      sfd.FileName = ""
+      sfd.Filter = "gpx files (*.gpx)|*.gpx"
+      If sfd.ShowDialog() = System.Windows.Forms.DialogResult.OK Then
+        SaveGpx(sfd.FileName)
         ' Disabled before Close so FormClosing does not ask about unsaved changes.
         btnSaveRoute.Enabled = False
         Me.Close()
@@ -264,12 +264,12 @@ Partial Public Class frmAddNavalRoute
         markerType = GMarkerGoogleType.blue_dot
       End If
 
-      Dim B1 As GMarkerGoogle = New GMarkerGoogle(gMapControl1.FromLocalToLatLng(e.X, e.Y), markerType)
-      overlay.Markers.Add(B1)
+      Dim marker As GMarkerGoogle = New GMarkerGoogle(gMapControl1.FromLocalToLatLng(e.X, e.Y), markerType)
+      overlay.Markers.Add(marker)
 
       Dim newCoord As GeoCoordinate
       Dim pointDistance As Double
-      newCoord = New GeoCoordinate(B1.Position.Lat, B1.Position.Lng)
+      newCoord = New GeoCoordinate(marker.Position.Lat, marker.Position.Lng)
 
       If lastPoint <> Nothing Then
         pointDistance = PlannerData.DistanceKm(lastPoint, newCoord)
@@ -289,26 +289,26 @@ Partial Public Class frmAddNavalRoute
       listViewEx2.Items.Clear()
 
       If waypointCount = 1 Then
-        Dim lvi As New System.Windows.Forms.ListViewItem(B1.Position.Lat.ToString(), 0)
+        Dim lvi As New System.Windows.Forms.ListViewItem(marker.Position.Lat.ToString(), 0)
 
-        lvi.SubItems.Add(B1.Position.Lng.ToString())
+        lvi.SubItems.Add(marker.Position.Lng.ToString())
         lvi.SubItems.Add("")
         lvi.SubItems.Add("")
         lvi.SubItems.Add(waypointCount.ToString())
         listViewEx2.Items.Add(lvi)
-        startLat = B1.Position.Lat.ToString
-        startLon = B1.Position.Lng.ToString
+        startLat = marker.Position.Lat.ToString
+        startLon = marker.Position.Lng.ToString
 
       Else
 
         Dim lvi As New System.Windows.Forms.ListViewItem(startLat, 0)
         lvi.SubItems.Add(startLon)
-        lvi.SubItems.Add(B1.Position.Lat.ToString)
-        lvi.SubItems.Add(B1.Position.Lng.ToString)
+        lvi.SubItems.Add(marker.Position.Lat.ToString)
+        lvi.SubItems.Add(marker.Position.Lng.ToString)
         lvi.SubItems.Add(waypointCount.ToString)
         listViewEx2.Items.Add(lvi)
-        endLat = B1.Position.Lat.ToString
-        endLon = B1.Position.Lng.ToString
+        endLat = marker.Position.Lat.ToString
+        endLon = marker.Position.Lng.ToString
 
       End If
     End If
@@ -357,24 +357,20 @@ Partial Public Class frmAddNavalRoute
     End If
   End Sub
 
-  Private Sub SaveGpx(ByVal FULL As String)
-    Dim cLatitude As String
-    Dim cLongitude As String
-    Dim intIndex As Integer
+  Private Sub SaveGpx(ByVal filePath As String)
+    Dim lastIndex As Integer
 
     ' Drops the trailing ";" so Split yields no empty last element, which Double.Parse would
     ' reject. Requires at least one appended point, because Length - 1 is -1 on an empty builder.
     latitudes.Remove(latitudes.Length - 1, 1)
     longitudes.Remove(longitudes.Length - 1, 1)
 
-    cLatitude = latitudes.ToString()
-    PlannerData.Latitudes = Array.ConvertAll(Of String, Double)(cLatitude.Split(";"c), AddressOf Double.Parse)
-    cLongitude = longitudes.ToString()
-    PlannerData.Longitudes = Array.ConvertAll(Of String, Double)(cLongitude.Split(";"c), AddressOf Double.Parse)
-    intIndex = PlannerData.Latitudes.Length - 1
+    PlannerData.Latitudes = Array.ConvertAll(Of String, Double)(latitudes.ToString().Split(";"c), AddressOf Double.Parse)
+    PlannerData.Longitudes = Array.ConvertAll(Of String, Double)(longitudes.ToString().Split(";"c), AddressOf Double.Parse)
+    lastIndex = PlannerData.Latitudes.Length - 1
 
     PlannerData.RouteStart = New GeoCoordinate(PlannerData.Latitudes(0), PlannerData.Longitudes(0))
-    PlannerData.RouteEnd = New GeoCoordinate(PlannerData.Latitudes(intIndex), PlannerData.Longitudes(intIndex))
+    PlannerData.RouteEnd = New GeoCoordinate(PlannerData.Latitudes(lastIndex), PlannerData.Longitudes(lastIndex))
 
     PlannerData.WaypointCount = PlannerData.Latitudes.Length
 
@@ -399,7 +395,7 @@ Partial Public Class frmAddNavalRoute
     gpxBuilder.AppendLine("</trk>")
     gpxBuilder.AppendLine("</gpx>")
 
-    Dim sw As TextWriter = New StreamWriter(FULL)
+    Dim sw As TextWriter = New StreamWriter(filePath)
     sw.Write(gpxBuilder.ToString)
 
     'close the stream
