@@ -297,7 +297,7 @@ Partial Class FrmFSXatWarConvoyPlanner
         Me.label9.TabIndex = 39
         Me.label9.Text = "    Default delay between Vehicles : "
         '
-        'ToolsFrm
+        'FrmFSXatWarConvoyPlanner
         '
         Me.AutoScaleDimensions = New System.Drawing.SizeF(6.0!, 13.0!)
         Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
@@ -323,9 +323,9 @@ Partial Class FrmFSXatWarConvoyPlanner
         Me.Name = "frmFSXatWarConvoyPlanner"
         Me.StartPosition = System.Windows.Forms.FormStartPosition.Manual
         Me.Text = "Create Vehicles Route"
-        AddHandler Me.FormClosing, AddressOf Me.ToolsFrm_FormClosing
-        AddHandler Me.FormClosed, AddressOf Me.ToolsFrm_FormClosed
-        AddHandler Me.Load, AddressOf Me.ToolsFrm_Load
+        AddHandler Me.FormClosing, AddressOf Me.FrmFSXatWarConvoyPlanner_FormClosing
+        AddHandler Me.FormClosed, AddressOf Me.FrmFSXatWarConvoyPlanner_FormClosed
+        AddHandler Me.Load, AddressOf Me.FrmFSXatWarConvoyPlanner_Load
         Me.groupBox2.ResumeLayout(False)
         Me.groupBox3.ResumeLayout(False)
         Me.contextMenuStrip1.ResumeLayout(False)

@@ -44,7 +44,7 @@ Partial Public Class FrmFSXatWarConvoyPlanner
         BrowseDir(PlannerData.SimRoot & "\Simobjects\GroundVehicles", treeView1.Nodes.Add("GroundVehicles"))
     End Sub
 
-    Private Sub ToolsFrm_Load(sender As Object, e As EventArgs)
+    Private Sub FrmFSXatWarConvoyPlanner_Load(sender As Object, e As EventArgs)
         listViewEx1.Columns.Add("ID", 30)
         listViewEx1.Columns.Add("Vehicle", 280)
         listViewEx1.Columns.Add("Speed", 55)
@@ -137,7 +137,7 @@ Partial Public Class FrmFSXatWarConvoyPlanner
                 'on selectionne un camion du treeview
                 comboBox1.Items.Clear()
                 Dim renderDetailCfg As New IniFile(treeView1.SelectedNode.Tag.ToString & "\sim.cfg")
-                Dim hi As String = ""
+                Dim modelFile As String = ""
                 Dim modelcoll As New ArrayList
                 If Not objectModel3D Is Nothing Then
                     objectModel3D = Nothing
@@ -173,16 +173,16 @@ Partial Public Class FrmFSXatWarConvoyPlanner
                             If model <> "" Then
 
                                 Dim modelCfg As New IniFile(treeView1.SelectedNode.Tag.ToString & "\model." & model & "\model.cfg")
-                                hi = modelCfg.GetValue("models", "normal").ToString()
-                                modelcoll.Add(hi)
+                                modelFile = modelCfg.GetValue("models", "normal").ToString()
+                                modelcoll.Add(modelFile)
                                 comboBox1.Items.Add(name)
-                                modelPaths.Add(treeView1.SelectedNode.Tag.ToString & "\model." & model & "\" & hi & ".mdl")
+                                modelPaths.Add(treeView1.SelectedNode.Tag.ToString & "\model." & model & "\" & modelFile & ".mdl")
                             Else
                                 Dim modelCfg As New IniFile(treeView1.SelectedNode.Tag.ToString & "\model\model.cfg")
-                                hi = modelCfg.GetValue("models", "normal").ToString()
-                                modelcoll.Add(hi)
+                                modelFile = modelCfg.GetValue("models", "normal").ToString()
+                                modelcoll.Add(modelFile)
                                 comboBox1.Items.Add(name)
-                                modelPaths.Add(treeView1.SelectedNode.Tag.ToString & "\model\" & hi & ".mdl")
+                                modelPaths.Add(treeView1.SelectedNode.Tag.ToString & "\model\" & modelFile & ".mdl")
                             End If
                         End If
                     Next
@@ -202,9 +202,9 @@ Partial Public Class FrmFSXatWarConvoyPlanner
         End If
     End Sub
 
-    Public Sub OnSceneryChanged(urb As SceneryChangeLevel, cdf As Scenery) Implements ReceiveSceneryChanged.OnSceneryChanged
+    Public Sub OnSceneryChanged(level As SceneryChangeLevel, scenery As Scenery) Implements ReceiveSceneryChanged.OnSceneryChanged
         Try
-            objectModel3D = cdf.ActiveObjectModel
+            objectModel3D = scenery.ActiveObjectModel
             If Not objectModel3D Is Nothing Then
                 ' A livery is set only when the model offers more than one. textures is indexed
                 ' like comboBox1, so the chosen variant's texture is applied.
@@ -305,10 +305,10 @@ Partial Public Class FrmFSXatWarConvoyPlanner
     End Sub
 
     Private Sub SavingColumn(path As String)
-        Dim gpxStringBuilder As New StringBuilder
+        Dim colBuilder As New StringBuilder
 
-        gpxStringBuilder.Append("<?xml version=""1.0"" encoding=""utf-8""?>" & Environment.NewLine)
-        gpxStringBuilder.Append("<groundUnits>" & Environment.NewLine)
+        colBuilder.Append("<?xml version=""1.0"" encoding=""utf-8""?>" & Environment.NewLine)
+        colBuilder.Append("<groundUnits>" & Environment.NewLine)
         ' One GroundUnitCool element is written per vehicle, not per row. The delays are read from
         ' txtmin and txtmax at this moment and are the same for every unit.
         For z = 0 To listViewEx1.Items.Count - 1
@@ -316,17 +316,17 @@ Partial Public Class FrmFSXatWarConvoyPlanner
 
             PlannerData.VehicleCount = PlannerData.VehicleCount + Convert.ToInt16(quant)
             For kh = 0 To Convert.ToInt32(quant) - 1
-                gpxStringBuilder.Append("<GroundUnitCool>" & Environment.NewLine)
-                gpxStringBuilder.Append("<modelName>" & Security.SecurityElement.Escape(listViewEx1.Items(z).SubItems(1).Text) & "</modelName>" & Environment.NewLine)
-                gpxStringBuilder.Append("<ktsSpeed>" & Security.SecurityElement.Escape(listViewEx1.Items(z).SubItems(2).Text) & "</ktsSpeed>" & Environment.NewLine)
-                gpxStringBuilder.Append("<delaymin>" & Security.SecurityElement.Escape(txtmin.Text) & "</delaymin>" & Environment.NewLine)
-                gpxStringBuilder.Append("<delaymax>" & Security.SecurityElement.Escape(txtmax.Text) & "</delaymax>" & Environment.NewLine)
-                gpxStringBuilder.Append("</GroundUnitCool>" & Environment.NewLine)
+                colBuilder.Append("<GroundUnitCool>" & Environment.NewLine)
+                colBuilder.Append("<modelName>" & Security.SecurityElement.Escape(listViewEx1.Items(z).SubItems(1).Text) & "</modelName>" & Environment.NewLine)
+                colBuilder.Append("<ktsSpeed>" & Security.SecurityElement.Escape(listViewEx1.Items(z).SubItems(2).Text) & "</ktsSpeed>" & Environment.NewLine)
+                colBuilder.Append("<delaymin>" & Security.SecurityElement.Escape(txtmin.Text) & "</delaymin>" & Environment.NewLine)
+                colBuilder.Append("<delaymax>" & Security.SecurityElement.Escape(txtmax.Text) & "</delaymax>" & Environment.NewLine)
+                colBuilder.Append("</GroundUnitCool>" & Environment.NewLine)
             Next
         Next
-        gpxStringBuilder.Append("</groundUnits>" & Environment.NewLine)
+        colBuilder.Append("</groundUnits>" & Environment.NewLine)
 
-        System.IO.File.WriteAllText(path, gpxStringBuilder.ToString)
+        System.IO.File.WriteAllText(path, colBuilder.ToString)
     End Sub
 
     Private Sub button2_Click(sender As Object, e As EventArgs)
@@ -341,25 +341,24 @@ Partial Public Class FrmFSXatWarConvoyPlanner
                 PlannerData.ModelNames.Add(listViewEx1.Items(z).SubItems(1).Text)
             Next
         Next
-        Dim y As New List(Of Integer)
         ' ModelNames is filled exactly as SaveColumn fills it before ShuffledVehicleOrder is called.
         ' Each returned value is shown in its own box.
-        y = PlannerData.ShuffledVehicleOrder()
-        If y IsNot Nothing Then
-            For Each ll In y
-                MessageBox.Show(ll.ToString)
+        Dim order As List(Of Integer) = PlannerData.ShuffledVehicleOrder()
+        If order IsNot Nothing Then
+            For Each vehicleIndex In order
+                MessageBox.Show(vehicleIndex.ToString)
             Next
         End If
     End Sub
 
-    Private Sub ToolsFrm_FormClosed(sender As Object, e As FormClosedEventArgs)
+    Private Sub FrmFSXatWarConvoyPlanner_FormClosed(sender As Object, e As FormClosedEventArgs)
         EventDistributor.Instance.UnRegisterComponent(Me)
         objectRenderer.Dispose()
         Dispose(True)
         MemoryHelper.FlushMemory()
     End Sub
 
-    Private Sub ToolsFrm_FormClosing(sender As Object, e As FormClosingEventArgs)
+    Private Sub FrmFSXatWarConvoyPlanner_FormClosing(sender As Object, e As FormClosingEventArgs)
         ' The prompt appears only when rows exist and the column has not been saved since the last
         ' Select. Answering Yes lets the close go ahead.
         If listViewEx1.Items.Count > 0 And btnSaveCol.Enabled = True Then
@@ -420,11 +419,11 @@ Partial Public Class FrmFSXatWarConvoyPlanner
                 Dim speed As String = node("ktsSpeed").InnerText
 
 
-                Dim items = New ListViewItem(index.ToString, 0)
-                items.SubItems.Add(modelName)
-                items.SubItems.Add(speed.ToString)
-                items.SubItems.Add("1")
-                listViewEx1.Items.Add(items)
+                Dim row = New ListViewItem(index.ToString, 0)
+                row.SubItems.Add(modelName)
+                row.SubItems.Add(speed)
+                row.SubItems.Add("1")
+                listViewEx1.Items.Add(row)
                 index = index + 1
             Next
         End If
