@@ -30,7 +30,7 @@ Public Class FrmSelectRoad
     Private nbClick As Integer
     Private points As List(Of RouterPoint) = New List(Of RouterPoint)
 
-    Private IndexGlobal As Integer = 3
+    Private lastPlayerIndex As Integer = 3
 
 #End Region
 
@@ -80,10 +80,10 @@ Public Class FrmSelectRoad
             ' The PBF file is opened a second time and loaded into memory for drawing. The router
             ' has read its own stream of the same file.
             Dim mapStream As Stream = New FileInfo(PlannerData.MapPath).OpenRead()
-            Dim dsro As MemoryDataSource = MemoryDataSource.CreateFromPBFStream(mapStream)
+            Dim mapData As MemoryDataSource = MemoryDataSource.CreateFromPBFStream(mapStream)
             mapStream.Close()
 
-            myMap.AddLayer(New LayerOsm(dsro, interpreter, myMap.Projection))
+            myMap.AddLayer(New LayerOsm(mapData, interpreter, myMap.Projection))
 
             ''add the route layer
             _layerRoute = New LayerRoute(New WebMercator())
@@ -366,11 +366,11 @@ Public Class FrmSelectRoad
 
             ' The timer stops on the first tick whose selected player index equals the one seen on
             ' the previous tick. The first tick compares against the starting value 3.
-            If ListPlayer.IndexPlayerSelected = IndexGlobal Then
+            If ListPlayer.IndexPlayerSelected = lastPlayerIndex Then
                 PleaseSelectLabel.Visible = True
                 timer1.Enabled = False
             Else
-                IndexGlobal = ListPlayer.IndexPlayerSelected
+                lastPlayerIndex = ListPlayer.IndexPlayerSelected
             End If
 
         End If
