@@ -243,20 +243,19 @@ Friend Class PlannerData
     Private Shared Sub WriteTextFile(ByVal filePath As String, ByVal text As String)
 
 
-        Dim XmlTextWriter As TextWriter
+        Dim writer As TextWriter
 
-        XmlTextWriter = New StreamWriter(filePath)
+        writer = New StreamWriter(filePath)
         ' Overwrites any existing file.
-        XmlTextWriter.Write(text)
-        XmlTextWriter.Flush()
-        XmlTextWriter.Close()
+        writer.Write(text)
+        writer.Flush()
+        writer.Close()
 
     End Sub
 
 
     Private Shared Function LoadXDocument(ByVal filePath As String) As XDocument
-        Dim gpxDoc As XDocument = XDocument.Load(filePath)
-        Return gpxDoc
+        Return XDocument.Load(filePath)
     End Function
 
 
@@ -408,19 +407,19 @@ Friend Class PlannerData
 
         End If
 
-        Dim XmlTextWriter As TextWriter
+        Dim writer As TextWriter
 
         ' Every ".gpx" in the path is replaced, e.g. route.gpx becomes route.oob.xml; other paths
         ' are written as given.
         If filePath.Contains(".gpx") Then
-            XmlTextWriter = New StreamWriter(filePath.Replace(".gpx", ".oob.xml"))
+            writer = New StreamWriter(filePath.Replace(".gpx", ".oob.xml"))
         Else
-            XmlTextWriter = New StreamWriter(filePath)
+            writer = New StreamWriter(filePath)
         End If
-        XmlTextWriter.Write(UnitsXml.ToString())
+        writer.Write(UnitsXml.ToString())
 
-        XmlTextWriter.Flush()
-        XmlTextWriter.Close()
+        writer.Flush()
+        writer.Close()
 
 
     End Sub
@@ -465,7 +464,7 @@ Friend Class PlannerData
             ' Shuffles the 1-based indices 1..VehicleCount by random sort keys, e.g. 3 gives a
             ' permutation of {1,2,3}. Returns Nothing when VehicleCount is below 1.
             Dim order As List(Of Integer) = Enumerable.ToList(Enumerable.OrderBy(Enumerable.Range(1, VehicleCount), Function(index) rnd.[Next]()))
-            Return Enumerable.ToList(order)
+            Return order
 
         End If
 
@@ -476,7 +475,6 @@ Friend Class PlannerData
 
     Public Shared Function DestinationPoint(ByVal latitude As Double, ByVal longitude As Double, ByVal bearing As Double, ByVal distance As Double) As GlobalCoordinates
 
-        Dim heading As Double = bearing
         ' Every call adds its distance to CumulativeDistance, including per-unit and per-waypoint
         ' offsets, so the total grows with each XML export.
         CumulativeDistance += distance
@@ -487,18 +485,18 @@ Friend Class PlannerData
 
         Dim startCoords As New GlobalCoordinates(CType(latitude, Angle), CType(longitude, Angle))
         ' Distance is in metres on the WGS84 ellipsoid.
-        Dim endCoords As GlobalCoordinates = calculator.CalculateEndingGlobalCoordinates(reference, startCoords, CType(heading, Angle), distance)
+        Dim endCoords As GlobalCoordinates = calculator.CalculateEndingGlobalCoordinates(reference, startCoords, CType(bearing, Angle), distance)
         Return endCoords
 
     End Function
 
 
-    Public Shared Function Azimuth(ByVal StartLat As Double, ByVal StartLong As Double, ByVal TimeStampLat As Double, ByVal TimestampLong As Double) As Double
+    Public Shared Function Azimuth(ByVal StartLat As Double, ByVal StartLong As Double, ByVal EndLat As Double, ByVal EndLong As Double) As Double
 
         Dim calculator As New GeodeticCalculator()
         Dim reference As Ellipsoid = Ellipsoid.WGS84
         Dim startCoords As New GlobalCoordinates(CType(StartLat, Angle), CType(StartLong, Angle))
-        Dim endCoords As New GlobalCoordinates(CType(TimeStampLat, Angle), CType(TimestampLong, Angle))
+        Dim endCoords As New GlobalCoordinates(CType(EndLat, Angle), CType(EndLong, Angle))
 
         Dim curve As GeodeticCurve = calculator.CalculateGeodeticCurve(reference, startCoords, endCoords)
 
@@ -507,12 +505,12 @@ Friend Class PlannerData
 
     End Function
 
-    Public Shared Function DistanceKm(ByVal StartCoord As GeoCoordinate, ByVal previousTimeStamp As GeoCoordinate) As Double
+    Public Shared Function DistanceKm(ByVal StartCoord As GeoCoordinate, ByVal EndCoord As GeoCoordinate) As Double
 
         Dim calculator As New GeodeticCalculator()
         Dim reference As Ellipsoid = Ellipsoid.WGS84
         Dim startCoords As New GlobalCoordinates(CType(StartCoord.Latitude, Angle), CType(StartCoord.Longitude, Angle))
-        Dim endCoords As New GlobalCoordinates(CType(previousTimeStamp.Latitude, Angle), CType(previousTimeStamp.Longitude, Angle))
+        Dim endCoords As New GlobalCoordinates(CType(EndCoord.Latitude, Angle), CType(EndCoord.Longitude, Angle))
 
         Dim curve As GeodeticCurve = calculator.CalculateGeodeticCurve(reference, startCoords, endCoords)
 
@@ -728,9 +726,9 @@ Friend Class PlannerData
     Public Shared Function SimObjectExists(ByVal SimObject As String, ByVal listPath As String) As Boolean
         ' Matching is exact and case-sensitive against whole lines. A missing list file throws
         ' FileNotFoundException.
-        Dim lInes() As String = File.ReadAllLines(listPath)
+        Dim lines() As String = File.ReadAllLines(listPath)
         Dim line As String
-        For Each line In lInes
+        For Each line In lines
             If SimObject = line Then Return True
         Next
         Return False
