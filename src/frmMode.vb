@@ -66,9 +66,8 @@ Partial Public Class frmMode
             config.WriteValue("CCPClient", "Active", "false")
         End If
 
-        Dim currentForm As Form = Me
         Me.Hide()
-        currentForm.Show()
+        Me.Show()
         splash.Close()
         Close()
     End Sub
