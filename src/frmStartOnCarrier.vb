@@ -15,7 +15,7 @@ Partial Public Class frmStartOnCarrier
 
   Private MyOverlay As GMap.NET.WindowsForms.GMapOverlay
   Private gCarrierUserMarker As GMap.NET.WindowsForms.GMapMarker
-  Private gCarrierUserOverlay As GMap.NET.WindowsForms.Markers.GMarkerGoogleType
+  Private gCarrierMarkerType As GMap.NET.WindowsForms.Markers.GMarkerGoogleType
   Private gFlagButton1 As Boolean
   Private gCarrierAltitude As Integer
   Private gLatitudeUser As Double
@@ -128,17 +128,17 @@ Partial Public Class frmStartOnCarrier
 
     For Each str As String In PlannerData.IniSections
 
-      Dim t() As String = CType(lstmodelName.ToArray(GetType(String)), String())
-      Dim q As Integer = GetIndex(t, str)
-      If q <> -1 Then
+      Dim modelNames() As String = CType(lstmodelName.ToArray(GetType(String)), String())
+      Dim modelIndex As Integer = GetIndex(modelNames, str)
+      If modelIndex <> -1 Then
         cmbCarrier.Items.Add(str)
-        lstModeltitles.Add(lstmodelName(q))
-        Dim strLatitude As String = lstlatitudes(q).ToString
+        lstModeltitles.Add(lstmodelName(modelIndex))
+        Dim strLatitude As String = lstlatitudes(modelIndex).ToString
         txtlat.Text = strLatitude
         ' Entry i of these two lists pairs with item i of cmbCarrier, because
         ' cmbCarrier_SelectedIndexChanged reads them by SelectedIndex.
         lstlatsUFOCarriers.Add(strLatitude)
-        lstlongsUFOCarriers.Add(lstLongitudes(q).ToString)
+        lstlongsUFOCarriers.Add(lstLongitudes(modelIndex).ToString)
 
       End If
 
@@ -280,8 +280,8 @@ Partial Public Class frmStartOnCarrier
     Dim MyMarker1 As GMap.NET.WindowsForms.Markers.GMarkerGoogle
     If MyOverlay IsNot Nothing Then
       Me.MyOverlay.Markers.Clear()
-      gCarrierUserOverlay = GMap.NET.WindowsForms.Markers.GMarkerGoogleType.green_dot
-      MyMarker1 = New GMap.NET.WindowsForms.Markers.GMarkerGoogle(position, gCarrierUserOverlay)
+      gCarrierMarkerType = GMap.NET.WindowsForms.Markers.GMarkerGoogleType.green_dot
+      MyMarker1 = New GMap.NET.WindowsForms.Markers.GMarkerGoogle(position, gCarrierMarkerType)
       Me.MyOverlay.Markers.Add(MyMarker1)
       Me.gMapControl1.Position = position
     End If
@@ -415,8 +415,8 @@ Partial Public Class frmStartOnCarrier
 
     If e.Button = Windows.Forms.MouseButtons.Right Then
       Me.MyOverlay.Markers.Clear()
-      gCarrierUserOverlay = GMap.NET.WindowsForms.Markers.GMarkerGoogleType.green_dot
-      Dim MyMarker1 As New GMap.NET.WindowsForms.Markers.GMarkerGoogle(Me.gMapControl1.FromLocalToLatLng(e.X, e.Y), gCarrierUserOverlay)
+      gCarrierMarkerType = GMap.NET.WindowsForms.Markers.GMarkerGoogleType.green_dot
+      Dim MyMarker1 As New GMap.NET.WindowsForms.Markers.GMarkerGoogle(Me.gMapControl1.FromLocalToLatLng(e.X, e.Y), gCarrierMarkerType)
       Me.MyOverlay.Markers.Add(MyMarker1)
 
 
@@ -570,8 +570,8 @@ Partial Public Class frmStartOnCarrier
       ' txtlon_Validated, a map click or a carrier selection.
       Dim position As New GMap.NET.PointLatLng(gLatitudeUser, gLongitudeUser)
       Me.MyOverlay.Markers.Clear()
-      gCarrierUserOverlay = GMap.NET.WindowsForms.Markers.GMarkerGoogleType.green_dot
-      Dim MyMarker1 As New GMap.NET.WindowsForms.Markers.GMarkerGoogle(position, gCarrierUserOverlay)
+      gCarrierMarkerType = GMap.NET.WindowsForms.Markers.GMarkerGoogleType.green_dot
+      Dim MyMarker1 As New GMap.NET.WindowsForms.Markers.GMarkerGoogle(position, gCarrierMarkerType)
       Me.MyOverlay.Markers.Add(MyMarker1)
     End If
   End Sub
@@ -583,8 +583,8 @@ Partial Public Class frmStartOnCarrier
     If txtlat.Text <> "" Then
       Dim position As New GMap.NET.PointLatLng(gLatitudeUser, gLongitudeUser)
       Me.MyOverlay.Markers.Clear()
-      gCarrierUserOverlay = GMap.NET.WindowsForms.Markers.GMarkerGoogleType.green_dot
-      Dim MyMarker1 As New GMap.NET.WindowsForms.Markers.GMarkerGoogle(position, gCarrierUserOverlay)
+      gCarrierMarkerType = GMap.NET.WindowsForms.Markers.GMarkerGoogleType.green_dot
+      Dim MyMarker1 As New GMap.NET.WindowsForms.Markers.GMarkerGoogle(position, gCarrierMarkerType)
       Me.MyOverlay.Markers.Add(MyMarker1)
     End If
   End Sub
