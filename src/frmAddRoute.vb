@@ -205,11 +205,10 @@ Public Partial Class frmAddRoute
     End Sub
 
     Private Sub ConvertOsmToPbf(ByVal pathOsm As String)
-        '    //Get name
+        'Get name
         Dim FileName As String = Path.GetFileNameWithoutExtension(pathOsm)
-        '    //Get extension
+        'Get extension
         Dim extension As String = Path.GetExtension(pathOsm)
-        '  
         Dim osmFolder As String = Path.GetDirectoryName(pathOsm)
 
         toolStripLabel1.Text = "Convert OSM to PBF..."
