@@ -88,12 +88,11 @@ Partial Public Class frmAddNavalRoute
 
     If result = System.Windows.Forms.DialogResult.OK Then
 
-      listViewEx2.Items.Clear()
-      overlay.Markers.Clear()
-
       PlannerData.ResetWaypoints()
       PlannerData.ReadGpx(openFileDialog1.FileName, "")
       If PlannerData.Latitudes Is Nothing Then Return
+      listViewEx2.Items.Clear()
+      overlay.Markers.Clear()
 
       ' Last index, not count, so the loop below runs 0 To waypointCount inclusive. Assumes the
       ' loaded route has at least one point.

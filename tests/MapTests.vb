@@ -22,6 +22,14 @@ Public Class MapTests
         map.Zoom = 10
         RightClick(map, "OnMouseDown", -131, 0)
         RightClick(map, "OnMouseDown", 131, 0)
+        ' A refused import (a GPX 1.0 file has no track point of its version) leaves the clicks shown.
+        Dim noTrack As String = Path.Combine(Path.GetTempPath(), Guid.NewGuid().ToString("N") & ".gpx")
+        File.WriteAllText(noTrack, "<?xml version=""1.0""?><gpx version=""1.0"" xmlns=""http://www.topografix.com/GPX/1/0""><trk><trkseg><trkpt lat=""43"" lon=""6"" /></trkseg></trk></gpx>")
+        Using boxes As IDisposable = AnswerDialogs("OK", New List(Of String)), dialog As IDisposable = AnswerFileDialog(noTrack)
+            CallPrivate(naval, "btnImpRoute_Click", Nothing, EventArgs.Empty)
+        End Using
+        Assert.Equal(2, map.Overlays(0).Markers.Count)
+        Assert.Single(CType(GetField(naval, "_listViewEx2"), ListView).Items)
         Dim gpx As String = Path.Combine(Path.GetTempPath(), Guid.NewGuid().ToString("N") & ".gpx")
         CallPrivate(naval, "SaveGpx", gpx)
 
