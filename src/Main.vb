@@ -289,6 +289,7 @@ Public Class Main
     End Sub
 
     Private Sub Main_FormClosing(sender As Object, e As FormClosingEventArgs)
+        If e.Cancel Then Return
 
         If Not isUpdating Then
             If MessageBox.Show("Are you sure you want to quit ?", "Confirm", MessageBoxButtons.YesNo, MessageBoxIcon.Question) = Windows.Forms.DialogResult.No Then

@@ -82,6 +82,14 @@ Public Class StartTests
             Dim convoy As String = Path.Combine(Application.StartupPath, "tmp", "Convoy1.oob.xml")
             File.WriteAllText(convoy, "<groundUnits />")
 
+            ' A screen that refused to close has cancelled the quit: no question, tmp kept.
+            Dim refused As New FormClosingEventArgs(CloseReason.UserClosing, True)
+            Using AnswerDialogs("Yes", seen)
+                CallPrivate(main, "Main_FormClosing", main, refused)
+            End Using
+            Assert.True(refused.Cancel)
+            Assert.True(File.Exists(convoy))
+
             Dim keep As New FormClosingEventArgs(CloseReason.UserClosing, False)
             Using AnswerDialogs("No", seen)
                 CallPrivate(main, "Main_FormClosing", main, keep)
